@@ -1,0 +1,83 @@
+Partial Class Lib_Settings
+    Inherits System.Windows.Forms.Form
+	
+	#Region "Windows Form Designer generated code "
+	
+	Public WithEvents txtDeltaTime_ms As System.Windows.Forms.TextBox
+	Public WithEvents LbLDeltaTime_ms As System.Windows.Forms.Label
+	Public WithEvents txtWeightInterval As System.Windows.Forms.TextBox
+	Public WithEvents LbLDeltaWeight As System.Windows.Forms.Label
+	Public WithEvents fraFastSpeedConfig As System.Windows.Forms.GroupBox
+	Public WithEvents FraFast As System.Windows.Forms.GroupBox
+	Public WithEvents LbLOutput1 As System.Windows.Forms.Label
+	Public WithEvents LbLOut1out2 As System.Windows.Forms.Label
+	Public WithEvents _Option1_2 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option1_1 As System.Windows.Forms.RadioButton
+	Public WithEvents FraSlow As System.Windows.Forms.GroupBox
+	Public WithEvents lblOut2Opt2 As System.Windows.Forms.Label
+	Public WithEvents lblOut2Opt1 As System.Windows.Forms.Label
+	Public WithEvents FraWgt_time As System.Windows.Forms.GroupBox
+	Public WithEvents txtSetpoint3 As System.Windows.Forms.TextBox
+	Public WithEvents txtSetpoint2 As System.Windows.Forms.TextBox
+	Public WithEvents txtSetpoint1 As System.Windows.Forms.TextBox
+	Friend WithEvents cbxSetPointIndex As System.Windows.Forms.ComboBox
+	Public WithEvents txtFill_Timeout_sec As System.Windows.Forms.TextBox
+	Public WithEvents Label2 As System.Windows.Forms.Label
+	Public WithEvents LbLTimeoutUnit As System.Windows.Forms.Label
+	Public WithEvents LblTimeout As System.Windows.Forms.Label
+	Public WithEvents txtFill_Timeout As System.Windows.Forms.TextBox
+	Public WithEvents LbLUnitSlowAmount As System.Windows.Forms.Label
+	Public WithEvents LbLUnitSetPoint As System.Windows.Forms.Label
+	Public WithEvents txtSlowSpeedAmount As System.Windows.Forms.TextBox
+	Public WithEvents ChkAutoCorrection As System.Windows.Forms.CheckBox
+	Public WithEvents txtBufferSize As System.Windows.Forms.TextBox
+	Public WithEvents LbLSlowAmount As System.Windows.Forms.Label
+	Public WithEvents LbLTargetAmount As System.Windows.Forms.Label
+	Public WithEvents LbLCounterPar As System.Windows.Forms.Label
+	Public WithEvents FraValidationLimits As System.Windows.Forms.GroupBox
+	Public WithEvents LbLUnitLoLim As System.Windows.Forms.Label
+	Public WithEvents LbLUnitHiLim As System.Windows.Forms.Label
+	Public WithEvents txtHiLimit As System.Windows.Forms.TextBox
+	Public WithEvents txtLoLimit As System.Windows.Forms.TextBox
+	Public WithEvents txtStartFromNumber As System.Windows.Forms.TextBox
+	Public WithEvents LbLHiLimit As System.Windows.Forms.Label
+	Public WithEvents LbLLoLimit As System.Windows.Forms.Label
+	Public WithEvents lbLStartFromNumber As System.Windows.Forms.Label
+	Public WithEvents FraFillingBy As System.Windows.Forms.GroupBox
+	Public WithEvents _OptFillingBy_1 As System.Windows.Forms.RadioButton
+	Public WithEvents _OptFillingBy_2 As System.Windows.Forms.RadioButton
+	Public WithEvents FraAutoTare As System.Windows.Forms.GroupBox
+	Public WithEvents LbLUnitTareLoLimit As System.Windows.Forms.Label
+	Public WithEvents LbLUnitTareHiLimit As System.Windows.Forms.Label
+	Public WithEvents ChkAutoTare As System.Windows.Forms.CheckBox
+	Public WithEvents txtTareHiLimit As System.Windows.Forms.TextBox
+	Public WithEvents txtTareLoLimit As System.Windows.Forms.TextBox
+	Public WithEvents LbLTareHiLimit As System.Windows.Forms.Label
+	Public WithEvents LbLTareLoLimit As System.Windows.Forms.Label
+    Public WithEvents GrBoxLibraryParameters As System.Windows.Forms.GroupBox
+    Public WithEvents GrLibrary As System.Windows.Forms.GroupBox
+    Public WithEvents ChkSave2Library As System.Windows.Forms.CheckBox
+    Public WithEvents txtLibName As System.Windows.Forms.TextBox
+	Friend WithEvents btnLibrary As System.Windows.Forms.Button
+    Friend WithEvents GrAdvanced As System.Windows.Forms.GroupBox
+    Friend WithEvents txtRS485address As System.Windows.Forms.TextBox
+    Friend WithEvents ChkRS485address As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkGetResultsimmediately As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkModeStartsByReset As System.Windows.Forms.CheckBox
+    Friend WithEvents GrFiltering As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFilter1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtFilter2 As System.Windows.Forms.TextBox
+    Friend WithEvents LbLDecimator As System.Windows.Forms.Label
+    Friend WithEvents txtDecimator As System.Windows.Forms.TextBox
+    Friend WithEvents GrAutoZero As System.Windows.Forms.GroupBox
+    Friend WithEvents chkAutoZeroAct As System.Windows.Forms.CheckBox
+    Friend WithEvents txtAutoZero_TimeLimit As System.Windows.Forms.TextBox
+    Friend WithEvents txtZeroMax As System.Windows.Forms.TextBox
+    Friend WithEvents txtZeroMin As System.Windows.Forms.TextBox
+    Friend WithEvents LbLUnit_AutoTare_TimeLimit As System.Windows.Forms.Label
+    Friend WithEvents LbLUnit_TareMin As System.Windows.Forms.Label
+    Friend WithEvents LbLUnit_TareMax As System.Windows.Forms.Label
+    Friend WithEvents LbLZeroMax As System.Windows.Forms.Label
+    Friend WithEvents LbLAutoTare_TimeLimit As System.Windows.Forms.Label
+	#End Region 
+End Class
