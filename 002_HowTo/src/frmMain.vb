@@ -155,6 +155,23 @@ Partial Public Class frmMain
     Private Sub btnSendUserCommand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendUserCommand.Click
         SendUserCommand()
     End Sub
+
+    Private Sub SendUserCommand()
+        ' Sends the typed command to the board found by Check LCIC (with CR when "with return" is
+        ' ticked) and shows its reply. The port stays open so that fast mode can be stopped.
+        Dim sCommand As String = txtUserCommand.Text
+        If ChkWithRet.Checked Then sCommand &= vbCr
+        Try
+            m_CommPort.Close()
+            If m_CommPort.sPortType = "USB" Then m_CommPort.SerialNumber = Serial_Number(m_LCICPort - 1)
+            m_CommPort.Open(m_LCICPort, iBaudRate, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            m_CommPort.Write(sCommand)
+            Read_Data_from_Board(4096)
+            btnStop_Fast_Mode.Enabled = True
+        Catch ex As Exception
+            WriteMessage(ex.Message)
+        End Try
+    End Sub
  
     ''' <summary>
     ''' Opens the port, sends the version query "V" and reads single characters until "LCIC" appears
@@ -164,7 +181,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function Is_LCIC_Port(ByVal port As Integer) As Boolean
 
-        Dim sthing As String
+        Dim sthing As String = ""
 
         Try
 
@@ -195,7 +212,7 @@ Partial Public Class frmMain
                 'You must clear the input buffer after every read call.
                 m_CommPort.ClearInputBuffer()
                 m_CommPort.Close()
-                Return True ' if we got here then serial port works and an Dornevan is present, so return the affirmative
+                Return sthing.IndexOf("LCIC") >= 0 ' the port works; a Dornevan is present only if it answered
             Catch ex As Exception
                 m_CommPort.Close()
                 Return False ' some error, so therefore assume there's no LCIC on the current port
