@@ -233,5 +233,45 @@ namespace JalveVex.Win.Widgets
 				}
 			}
 		}
+
+		int numberScale=1;
+		/// <summary>
+		/// Value counts in steps of 1/NumberScale of the unit on the scale: with NumberScale 2,
+		/// Value 56 is 28 on the scale, and the scale numbers are divided by 2 as well.
+		/// </summary>
+		[Category("Appearance")]
+		[DefaultValue(1)]
+		[Description("Value units per unit of the scale numbers")]
+		public int NumberScale
+		{
+			get { return numberScale; }
+			set { 
+				if(numberScale!=value)
+				{
+					numberScale=value;
+					Invalidate();
+				}
+			}
+		}
+
+		/// <summary>
+		/// The value in scale units: Value divided by NumberScale. Setting it rounds to the
+		/// nearest Value.
+		/// </summary>
+		[Browsable(false)]
+		[DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public double ScaledValue
+		{
+			get { return Value/(double)numberScale; }
+			set { Value=(int)Math.Round(value*numberScale); }
+		}
+
+		/// <summary>
+		/// Scale numbers are shown in scale units.
+		/// </summary>
+		protected override string FormatValue(int value)
+		{
+			return (value/(double)numberScale).ToString("0.##");
+		}
 	}
 }

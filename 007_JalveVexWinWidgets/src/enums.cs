@@ -3,19 +3,28 @@ namespace JalveVex.Win.Widgets
     using System;
     using System.ComponentModel;
 
+    /// <summary>
+    /// The frame InstrumentationControl draws round its work area (see Bevel). Two designers
+    /// cast a number, 3 and 8, where their twin designers name Raised and Flat3D, so those two
+    /// members keep places 3 and 8.
+    /// </summary>
     public enum BevelStyle
     {        
         None,
         Flat,
         Single,
-        Double,
         Raised,
+        Double,
         Lowered,
         DoubleRaised,
         DoubleLowered, 
+        Flat3D,
         FrameRaised, 
-        FrameLowered
-        
+        FrameLowered,
+        Depressed,
+        Raised2,
+        WellFrame,
+        Reversed
     }
 
     /// <summary>
@@ -119,7 +128,12 @@ namespace JalveVex.Win.Widgets
         RightTriangle,
         Octagon,
         Parallelogram,
-        None
+        None,
+        ArrowWide,
+        RectBevel60,
+        Round3,
+        Round4,
+        Triangle270
     }
     
     public enum SliderElementsPosition
@@ -155,6 +169,10 @@ namespace JalveVex.Win.Widgets
         /// Scroll in reverse mode: right-to-left if 
         /// text is biger that width of the control, left-to-right otherwise
         /// </summary>
-        Reverse
+        Reverse,
+        /// <summary>
+        /// Matrix has no scroll case for this style, so the text stays still at the left.
+        /// </summary>
+        UseCapAndBase
     }
 }
