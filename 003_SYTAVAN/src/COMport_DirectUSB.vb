@@ -83,6 +83,8 @@ Public Class COMport_DirectUSB
             m_Serial.ReadBufferSize = BufferSize
             m_Serial.WriteTimeout = Timeout
             m_Serial.Open()
+            ' A closed Windows port keeps nothing; the pseudo-terminal keeps what came after a close
+            m_Serial.DiscardInBuffer()
         End If
     End Sub
 
