@@ -6,6 +6,8 @@ ROOT="$(cd "$(dirname "$0")" && pwd)"
 cd "$ROOT"
 dotnet build LCIC-WIM.sln -nologo -v q -clp:ErrorsOnly || exit 1
 . stubs/env.sh || exit 1
+# 005 starts only where the calibration (003) and settings (006) programs are installed
+005_LCICWIMPARAM/install.sh /tmp/lcic-wim-installed >/dev/null || exit 1
 PACKAGES="${NUGET_PACKAGES:-$HOME/.nuget/packages}"
 RUNNER="$PACKAGES/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 passed=0; failed=0; status=0

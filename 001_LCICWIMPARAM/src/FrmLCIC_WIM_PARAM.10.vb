@@ -344,8 +344,10 @@ Partial Public Class FrmLCIC_WIM_PARAM
             iLR_WriteVerifyCounter = 0
             iLR_sNoValueCounter = 0
             Flag_Download_param_Success = True
-            FLag_TMP_Save_Board = True
+            FLag_TMP_Save_Board2 = True
             Get_Right_To_Save()
+            ' The "{" handshake of a locked board leaves the port closed; the writes need it open.
+            m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
 
             For jk = 0 To iMAX_PARAM
                 ' Cancel is checked only between parameters. Answering No continues with the same

@@ -95,9 +95,9 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
     Public Sub Get_Right_To_Save()
         ' Only applies while a board save is pending. Otherwise there is nothing to check.
-        If FLag_TMP_Save_Board Then
+        If FLag_TMP_Save_Board2 Then
             If FLag_Version_Before_Param_Locked Then
-                FLag_TMP_Save_Board = False
+                FLag_TMP_Save_Board2 = False
                 Exit Sub
             End If
             'check if it locked
@@ -121,7 +121,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                 Call Do_End_Application()
                 Exit Sub
 L_1:
-                FLag_TMP_Save_Board = False 'The board is unlocked
+                FLag_TMP_Save_Board2 = False 'The board is unlocked
             End If
         Else
             'the board is locked

@@ -12,8 +12,6 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
     Private Const iMAX_PARAM As Integer = 1999
 
-    Const ci_MaxItemsLastGraph As Integer = 50
-
     ''' <summary>
     ''' Length of the preallocated USB string buffers.
     ''' </summary>
@@ -269,6 +267,9 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
 
         Create_Coll()
+        ' On an RS-485 bus the form's context menu offers "RS485->n" for each board the address
+        ' form holds.
+        If iFirstRS485Address > 0 Then CreateItemsForConMenu()
         Are_data_Invalid()
 
 

@@ -3,8 +3,6 @@ Imports System.ComponentModel
 Partial Public Class FrmLCIC_WIM_PARAM
     Inherits System.Windows.Forms.Form
 
-    Const ci_MaxItemsLastGraph As Integer = 50
-
     Function Is_LCIC_Port_OLD(ByVal port As Integer) As Boolean
 Start:
         m_LCICPort = port
@@ -279,7 +277,7 @@ new_add_1:
                                     sWgt_A2D = sFTR.Substring(0, iLenFTR - 1)
 
                                     If IsNumeric2(sWgt_A2D) Then
-                                        sFTR = iA2D
+                                        sFTR = sWgt_A2D
                                     Else
 
                                     End If

@@ -24,8 +24,6 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
 #Region " Module level variables "
 
-    Const ci_MaxItemsLastGraph As Integer = 50
-
     'Added 6-20-06 to use with Graph on this form
 
 
@@ -473,7 +471,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                 Try
 
                     Me.Refresh()
-                    Me.F_SEL_PRT.Refresh()
+                    GlobalConsts.F_SEL_PRT.Refresh()
                     If Not (zast Is Nothing) Then
                         zast.ProgressBar1.Visible = True
                         zast.ProgressBar1.Value = CInt(0.04 * zast.ProgressBar1.Maximum)
@@ -566,7 +564,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                     Loop
 
                 End Try
-                Me.F_SEL_PRT.Refresh()
+                GlobalConsts.F_SEL_PRT.Refresh()
                 Return 1
             Else
                 Do_End_Application()

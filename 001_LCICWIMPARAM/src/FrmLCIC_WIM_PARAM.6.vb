@@ -6,7 +6,6 @@ Imports JalveVex.Win.Widgets
 
 Partial Public Class FrmLCIC_WIM_PARAM
     Inherits System.Windows.Forms.Form
-    Private Const ci_MaxItemsLastGraph As Int32 = 50
 
 
 
@@ -99,8 +98,6 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
 #Region "Header"
 
-    Const N_Flag_No As Int32 = 10
-    Const N_Flag_N_Key As Int32 = 11
 
 #End Region
 

@@ -10,10 +10,6 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
     'Parameter - 40
     'toolTip feature
-    ''' <summary>
-    ''' Used as a 10 ms pause between serial writes.
-    ''' </summary>
-    Private Const N_Flag_No As Integer = 10
 
     Public WithEvents LbLResolution As System.Windows.Forms.Label
 
@@ -762,7 +758,7 @@ GetAddressAgain:
         Return False
     End Function
 
-    Private Sub Update_RS485Address2(ByVal iRS485Address As Integer)
+    Private Sub Update_RS485Address(ByVal iRS485Address As Integer)
         GrCurWeight.Text = "Current Reading (RS485 address = " + CStr(iRS485Address) + ")"
 
     End Sub

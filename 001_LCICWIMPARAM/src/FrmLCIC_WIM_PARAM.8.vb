@@ -84,7 +84,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
     End Sub
 
     Private Sub Read_LCIC_WIM_CHK(ByVal iAddress As Integer, ByRef Check_Box As System.Windows.Forms.CheckBox, _
- ByRef iChkValueBRD As Integer, ByRef iChkValuePC As Integer, ByVal sDefaultValue As String, ByVal Container)
+ ByRef iChkValueBRD As Integer, ByRef iChkValuePC As Integer, ByVal sDefaultValue As String, ByVal Container As Object)
         Dim sCom As String = "R" & iAddress.ToString & Chr(13)
         Dim sError As String
         If bReadAfterSave_Flag(iAddress) = 1 Then

@@ -10,7 +10,7 @@ Imports System.IO.Ports
 Partial Public Class FrmLCIC_WIM_PARAM
     Inherits System.Windows.Forms.Form
     '****************************************************************************************
-    Public Sub Init_Directory(ByVal sPrefix As String, ByVal openFileDialog1 As OpenFileDialog)
+    Public Sub Init_Directory(ByVal sPrefix As String, ByVal openFileDialog1 As FileDialog)
         Dim i As Integer = 2
 
         sLOG_Dir = Appldir & "\LOG"

@@ -944,7 +944,6 @@ Inherits System.Windows.Forms.Form
    ''' Starts at 0, which is not N_Flag_No (10); it matches no N_Flag code until one is assigned.
    ''' </summary>
    Dim N_Flag As Integer
-   Const N_Flag_N_Key As Integer = 11
    Const N_Flag_N_W As Integer = 12
    Dim Board_isBuzy_by_another_Application As Boolean
    Dim PrevLbLNext_Text As String

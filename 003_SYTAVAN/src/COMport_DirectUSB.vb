@@ -79,7 +79,12 @@ Public Class COMport_DirectUSB
             FT_SetDataCharacteristics(m_Handle, CByte(DataBit), CByte(If(StopBit = DataStopBit.StopBit_1, 0, 2)), CByte(Parity))
             FT_SetTimeouts(m_Handle, Timeout, Timeout)
         Else
-            m_Serial = New SerialPort("COM" & Port, BaudRate, CType(Parity, IO.Ports.Parity), DataBit, CType(StopBit, StopBits))
+            Dim sName As String = "COM" & Port
+            ' Where a port is a file (Mono), it stays the one beside the program when the program
+            ' changes its working folder
+            Dim sBeside As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sName)
+            If Not IO.File.Exists(sName) AndAlso IO.File.Exists(sBeside) Then sName = sBeside
+            m_Serial = New SerialPort(sName, BaudRate, CType(Parity, IO.Ports.Parity), DataBit, CType(StopBit, StopBits))
             m_Serial.ReadBufferSize = BufferSize
             m_Serial.WriteTimeout = Timeout
             m_Serial.Open()

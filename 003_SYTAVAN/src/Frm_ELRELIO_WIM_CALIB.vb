@@ -3,7 +3,7 @@ Imports System.Text
 Imports System.Configuration.Install
 Imports System.Runtime.InteropServices
 
-Partial Public Class frm_ELRELIO_WIM_CALIB
+Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
 
     ''' <summary>

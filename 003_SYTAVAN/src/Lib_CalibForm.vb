@@ -113,7 +113,7 @@ Partial Public Class Lib_CalibForm
             i = 0
             For Each a_fn In sLib_FilesSortedByNameA_Z
                 adt = File.GetLastWriteTime(sLib_FilesSortedByNameA_Z(i))
-                sLib_FilesSortedByDateA_Z(i) = a_fn.Replace(GlobalConsts.Full_Library_Dir_name + "\", "")
+                sLib_FilesSortedByDateA_Z(i) = Path.GetFileName(a_fn)
                 Dim BlankPosition, BlankPositionTerget As Integer
                 Dim BlankTimeStr As String
                 BlankPositionTerget = 20
@@ -403,7 +403,7 @@ Partial Public Class Lib_CalibForm
                 ' The list entry is "name...date". GetShortLibFileName keeps the text up to and
                 ' including ".Lbr".
                 ShortLbr_FileName = GetShortLibFileName(Selected_Lib_string)
-                ShortLbr_FilePath = GlobalConsts.Full_Library_Dir_name + "\" + ShortLbr_FileName
+                ShortLbr_FilePath = Path.Combine(GlobalConsts.Full_Library_Dir_name, ShortLbr_FileName)
                 If System.IO.File.Exists(ShortLbr_FilePath) Then
                     Dim mybufFileAttributes As System.IO.FileAttributes = _
                         System.IO.File.GetAttributes(ShortLbr_FilePath)
@@ -593,7 +593,7 @@ Partial Public Class Lib_CalibForm
             Dim SortedLbr__FileName As String
             Dim p__start_point_of_bad_text As Integer
             SortedLbr__FileName = Lst_bx_LibraryFiles.SelectedItem.ToString
-            lbr__PATH_string = GlobalConsts.Full_Library_Dir_name + "\" + SortedLbr__FileName
+            lbr__PATH_string = Path.Combine(GlobalConsts.Full_Library_Dir_name, SortedLbr__FileName)
             do_current_protocoll("File selected from Library: " + vbNewLine + SortedLbr__FileName)
             p__start_point_of_bad_text = lbr__PATH_string.IndexOf("...")
             ' The list text is "name...date". The path is cut at the first "..." so that the date
@@ -1037,6 +1037,20 @@ Partial Public Class Lib_CalibForm
             Exit Do
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Writes the sort state in the layout ReadFileLibSort reads: a first line, the A-Z marker,
+    ''' the date choice and an end line. Nothing is written while the file was found unreachable.
+    ''' </summary>
+    Public Sub SaveToFileLibSort()
+        If Flag_No_Access_to_CALIB_LIB Then Exit Sub
+        Try
+            File.WriteAllLines(csCALIB_LIB_TXT, New String() {csCALIB_LIB_TXT & " Begin", _
+                "LbLBG_A_Z.Visible:" & LbLBG_A_Z.Visible.ToString(), "RB_Date.Checked:" & RB_Date.Checked.ToString(), csCALIB_LIB_TXT & " End"})
+        Catch ex As Exception
+            GlobalConsts.Add_to_LogFile("SaveToFileLibSort: ex=" + ex.Message)
+        End Try
+    End Sub
     ''' <summary>
     ''' The active arrow gets no tooltip. The other arrow gets the tip for the opposite direction
     ''' with the current key.
@@ -1116,7 +1130,7 @@ Partial Public Class Lib_CalibForm
         Do
             Added_in_part = "(" & CStr(iter) & ").Lbr"
             lib_fn = GlobalConsts.Master_M_Form.txtCalib_Name.Text + Added_in_part
-            full_lib_file_nam = GlobalConsts.Full_Library_Dir_name + "\" + lib_fn
+            full_lib_file_nam = Path.Combine(GlobalConsts.Full_Library_Dir_name, lib_fn)
             If (Not Directory.Exists(GlobalConsts.Full_Library_Dir_name)) Then
                 Directory.CreateDirectory(GlobalConsts.Full_Library_Dir_name)
             End If

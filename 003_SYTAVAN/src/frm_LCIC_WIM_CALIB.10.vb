@@ -10,22 +10,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
 
 
 
-#Region " invalid chars in file name "
-    ''' <summary>
-    ''' Used here only as display text after the invalid-name message; the leading line feed and
-    ''' carriage return put the list on its own line.
-    ''' </summary>
-    Const csInvalidChars4FileName = "" & vbLf & vbCr & " " & "/" _
-      & "  " & "\" _
-          & "  " & """" _
-          & "  " & "," _
-          & "  " & ">" _
-          & "  " & "<" _
-          & "  " & "|" _
-          & "  " & ":" _
-          & "  " & "*" _
-          & "  " & "?"
-#End Region
 
 
     ' ------------------------------------------------------------------------------------------
@@ -147,7 +131,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                     Dim Param_File_name As String
                     ' first check about libraryfile existence
                     ' and ask user to replace existing libray file
-                    Param_File_name = Full_Library_Dir_name & "\" & txtCalib_Name.Text & ".Lbr"
+                    Param_File_name = IO.Path.Combine(Full_Library_Dir_name, txtCalib_Name.Text & ".Lbr")
                     ' An existing .Lbr file with this name is looked for only with a correct
                     ' password and Save to Library checked.
                     If File.Exists(Param_File_name) Then

@@ -161,7 +161,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                     MsgBoxDebug2("Try3b Try_Save_To_Bord() exe =")
 
                     Library_File_name = Me.txtCalib_Name.Text & ".Lbr"
-                    Dim FullLibFileName As String = Full_Library_Dir_name & "\" & Library_File_name
+                    Dim FullLibFileName As String = IO.Path.Combine(Full_Library_Dir_name, Library_File_name)
                     If (System.IO.Directory.Exists(Full_Library_Dir_name) = False) Then
                         System.IO.Directory.CreateDirectory(Full_Library_Dir_name)
                     End If
@@ -650,7 +650,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 LoadStr = LineInput(FN)
                 If LoadStr = "Dana from VELLENO" Then
                     FileClose(FN)
-                    sUp1_PathFileName = "..\" & FName
+                    sUp1_PathFileName = Path.Combine("..", FName)
                     If File.Exists(sUp1_PathFileName) = False Then
                         FileCopy(FName, sUp1_PathFileName)
 

@@ -7,9 +7,7 @@ Imports SDMan
 Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
     ' Flag for Auto Exit from Card Mode
-    Private Const ciFlag_StartZeroNLSAStatus As Integer = 11
     '   This is for method Write_LCIC_WIM_4 and  Write_LCIC_WIM_44
-    Private Const cMaxLoadApplied As Single = 150000.0!
     ' Maximum Load Possible from Physical point of view
     '   This flag will tell, that Card has A2D converter. (For 4 channel load span fix).
     '   This is string for Saving Card Version.

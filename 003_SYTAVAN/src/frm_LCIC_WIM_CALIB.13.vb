@@ -65,10 +65,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
         Coll.Add(txtLoadCellOutput_SIM)
     End Sub
 
-    ''' <summary>
-    ''' Read command for parameter 304, ending in CR like the other board commands.
-    ''' </summary>
-    Public Const cR_304_BoardResetByInp4_N As String = "R304" & vbCr
 
     '==================================================================================
 

@@ -9,7 +9,6 @@ Imports SDMan.DataService
 Imports System.Configuration.ConfigurationSettings
 Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
-    Private Const ciFlag_StartZeroNLSAStatus As Integer = 11
 
     ''' <summary>
     ''' Scans for the board on m_LCICPort at iBaudRateCur. Returns "UserStoppedAddScan", "RS232adr0"
@@ -254,30 +253,6 @@ AddressCounter:
         Loop
     End Function
 
-#Region ""
-    ''' <summary>
-    ''' Commands are "W", a parameter number and CR, then the value and CR. Constants that end after
-    ''' the number get their value appended by the caller; the rest carry a fixed value.
-    ''' </summary>
-    Public Const cW_WIM_AUTOZERO_WGT_LO_N As String = "W1048" & vbCr
-    Public Const cW_WIM_AUTOZERO_WGT_UP_N As String = "W1049" & vbCr
-    Private Const cW_Start_WgtAuto_Timeout_ms As String = "W1201" & vbCr & "10" & vbCr
-    Private Const cW_End_WgtAuto_Timeout_ms As String = "W1202" & vbCr & "10" & vbCr
-    Private Const cW_Start_WgtThre_Timeout_ms As String = "W1204" & vbCr & "10" & vbCr
-    Private Const cW_Threshold_TimeoutLo_ms As String = "W1205" & vbCr & "10" & vbCr
-    Private Const cW_Threshold_TimeoutUp_ms As String = "W1206" & vbCr & "10" & vbCr
-    Private Const cW_Threshold_TimeoutLoUp_ms As String = "W1207" & vbCr & "10" & vbCr
-    Private Const cW_Interval_perc As String = "W1208" & vbCr & "25" & vbCr
-    Private Const cW_StartInterval_perc As String = "W1209" & vbCr & "25" & vbCr
-    Private Const cW_AccumulatedDelta As String = "W1210" & vbCr & "1" & vbCr
-    Private Const cW_ExpectedSpeed As String = "W1211" & vbCr & "30" & vbCr
-    Private Const cW_CowmodeStartsByReSet As String = "W1074" & vbCr & "1" & vbCr
-    Public Const cW_WIM_WITH_PC_N As String = "W1039" & vbCr & "1" & vbCr
-    Public Const cW_WIM_THRESHOLD_N As String = "W1042" & vbCr
-    Public Const cW_WIM_SCALE_WIDTH_N As String = "W1044" & vbCr & "0.85" & vbCr
-    Public Const cW_WIM_MAX_SPEED_N As String = "W1045" & vbCr & "45" & vbCr
-
-#End Region
     ''' <summary>
     ''' Opens, appends one line and closes on every call, so iA2DFile must be a free file number and
     ''' sA2DFile must be set beforehand.

@@ -159,7 +159,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
     ''' </summary>
     Private Function Allow_Find_Board_Using_AppL() As Boolean
         Dim iFile_ID As Integer
-        Dim sFileName As String = "..\Serial_Number.txt"
+        Dim sFileName As String = IO.Path.Combine("..", "Serial_Number.txt")
         Dim sLine As String
         iFile_ID = FreeFile()
         If System.IO.File.Exists(sFileName) Then
@@ -535,7 +535,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Me.txtZeroBalance_REAL.Text = ""
         End If
 nxt0:
-        Flag_VELLENO_allows_FastDigCalib = True
+        Flag_IMS_allows_FastDigCalib = True
         Do_Interface_ForSIM_CALIBRATION(True)
         ' Next stays disabled until the operator changes something.
         Me.btnNext.Enabled = False

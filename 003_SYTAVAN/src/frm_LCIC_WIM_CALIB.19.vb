@@ -1,7 +1,6 @@
 Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
 
-    Private Const ciFlag_StartZeroNLSAStatus As Integer = 11
 
 
     Public Sub Do_mainLoop()

@@ -82,7 +82,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Combo_Box.Text = OldCBX_Text_Unit
             Exit Sub
         End If
-        If Combo_Box.Name = "CbxLoadCellmV" Then
+        If Combo_Box.Name = "CbxLoadCellmV_V" Then
             Combo_Box.Text = OldCBX_Text_mV_V
             Exit Sub
         End If

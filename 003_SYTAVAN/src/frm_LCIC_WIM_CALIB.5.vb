@@ -6,7 +6,6 @@ Imports System.IO.Ports
 Imports System.Windows.Forms
 Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
-    Const ciFlag_StartZeroNLSAStatus As Integer = 11
 
     Private Sub frm_LCIC_WIM_CALIB_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim Selected_Port As Integer
@@ -96,7 +95,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Selected_Port = F_SEL_PRT.Get_Port_NumberFromFile()
             If Selected_Port >= 1 And Selected_Port <= 255 Then
 
-                Flag_AppLSupports_NonLinearScale = GetAppLSupports_NonLinearScale()
                 iFirstRS485Address = iFirstRS485Address       ' 08 06 16
                 If iFirstRS485Address = 999 Then
                     m_LCICPort = Selected_Port
@@ -107,7 +105,8 @@ Partial Public Class frm_LCIC_WIM_CALIB
                         F_SEL_RS485Address.Hide()
                     End If
                     If Is_LCIC_Port(Selected_Port) Then
-
+                        ' The board's version is known from here on.
+                        Flag_AppLSupports_NonLinearScale = GetAppLSupports_NonLinearScale()
                         MasterForm_Flag = True
                         m_LCICPort = Selected_Port
                         F_SEL_PRT.Save_LastPort_Config(m_LCICPort)
@@ -129,6 +128,9 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 Exit Do
             End If
         Loop
+        ' On an RS-485 bus the form's context menu offers "RS485->n" for each board the address
+        ' form holds.
+        If iFirstRS485Address > 0 Then CreateItemsForConMenu()
         App_To_ErrorLogFile(Me.Text, 0)
         F_SEL_PRT.Top = 0
         F_SEL_PRT.Left = 580

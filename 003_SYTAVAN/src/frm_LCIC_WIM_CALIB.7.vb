@@ -244,6 +244,9 @@ Partial Public Class frm_LCIC_WIM_CALIB
             A2D_WGT_Flag = True
 
             GlobalConsts.m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            ' What an earlier exchange left unread (a write's reply is longer than ResponseLength)
+            ' is not this command's reply.
+            GlobalConsts.m_CommPort.ClearInputBuffer()
             iStartTime = 0
 
             Dim i As Integer = 0
@@ -567,11 +570,11 @@ Partial Public Class frm_LCIC_WIM_CALIB
             'WRITE HERE CHANGES TO LCIC PARAMETERS : W_CURRENT_STEP = 0, string  for checking disconnection of the board
             Write_LCIC_WIM_6("W0" & vbCr & "43605" & vbCr, "0", LBLWork, "000000", ResponseString, Progress_Bar1)
 
-            CheckResponseString = Me.LBLWork.Text
+            CheckResponseString = "43605"
 
             Read_LCIC_WIM3("R0" & vbCr, "0", LBLWork, "0", CheckResponseString_2)
 
-            CheckResponseString_2 = Me.LBLWork.Text
+            CheckResponseString_2 = Val(CheckResponseString_2).ToString("0")
             current_Step = 2
             If (CheckResponseString_2 <> CheckResponseString) Then
                 ParamLockPW.Update_PW_Timeout()

@@ -6,7 +6,6 @@ Imports SDMan
 
 Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
-    Private Const ciFlag_StartZeroNLSAStatus As Integer = 11
 
     ' ###################################################
 
@@ -465,7 +464,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 ' hidden. The welcome label then shows the locked or first warning text, with
                 ' the progress bar placed directly under it at the same width.
                 If frm.LbLWelcome.Width > frm.LbLAutoSize0.Width Then
-                    frm.LbL_LCIC_WIM.Visible = False
+                    frm.LbL_ELRELIO_WIM.Visible = False
                     frm.LbLWelcomTo.Visible = False
                     frm.LbLCalib.Visible = False
                     frm.LBLFoot.Visible = False

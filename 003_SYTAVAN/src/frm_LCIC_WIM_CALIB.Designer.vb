@@ -31,7 +31,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
         LbLNext__Text = ""
         i_RS485_address_Min = 0
         i_RS485_address_Max = 64
-        LbLNext_Text = ""
         sUp1_PathFileName = ""
         Flag_Allow_Find_Board_Using_AppL = False
         Flag_Apllication_Send_to_board_Hello = False

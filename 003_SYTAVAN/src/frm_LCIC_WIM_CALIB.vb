@@ -164,7 +164,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
 
     Private Timing_Test_countr As Integer
     Private Flag_Version_APPL As Boolean
-    Private LbLNext_Text As String
     Private sUp1_PathFileName As String
     Private Const csSerial_Number_txt As String = "Serial_Number.txt"
     Private Flag_Allow_Find_Board_Using_AppL As Boolean

@@ -5,12 +5,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
     Inherits System.Windows.Forms.Form
 #Region " members "
     '****1 Declarations ************
-    ''' <summary>
-    ''' Status 11 means the zero is being taken. ClickWeight22 moves it to 222 (waiting for the
-    ''' weight), but only from 11.
-    ''' </summary>
-    Private Const ciFlag_StartZeroNLSAStatus As Integer = 11 'Waiting ZERO
-    Private Const ciFlag_WgtZeroNLSAStatus As Integer = 222 'Waiting WGT
 
 
     'Text properties

@@ -375,7 +375,7 @@ ExecuteRounding:
                 bNonValidData = True
             End Try
         Else
-            LbLZeroA2D_LC.Text = CStr(0.01)
+            LbLGainStep1Val.Text = CStr(0.01)
             If IsNumeric2(LbLGainStep1Val.Text) Then
                 dGain_old = CDbl(LbLGainStep1Val.Text)
             Else

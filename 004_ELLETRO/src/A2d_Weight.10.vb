@@ -319,7 +319,7 @@ Partial Public Class A2d_Weight
         End If
 
     End Sub
-    Private Sub Do_En_Dis_Btn_Txt_High_Speed_Mode(ByVal FT As Boolean)
+    Friend Sub Do_En_Dis_Btn_Txt_High_Speed_Mode(ByVal FT As Boolean)
         If Activated_form_Flag = False Then Exit Sub 'No echo commands as the system starts
 
         ' FT True leaves only Stop usable and hides the save-to-file button. FT False reverses

@@ -578,11 +578,14 @@ Partial Public Class A2d_Weight
             Port_Stop_Flag = False
             Port_Cont_Flag = True
             ' On Resume, filters, setpoints, setpoint flags and analog outputs are read again
-            ' before the saved message is restored.
+            ' before the saved message is restored. The main loop is held off meanwhile: the
+            ' reads let its timer run, and its commands would mix with theirs on the port.
+            TimerMainLoop.Enabled = False
             Read_Filters_Parameters()
             Read_Setpoint_parameters()
             Init_Setpoints_Flags()
             Read_Output_Analog_Parameters("0")
+            TimerMainLoop.Enabled = True
             LbLErrorMessage.Text = PrevLbLNext_Text
             toolTip1.SetToolTip(sender, csClick_Stop_to_run_other_appl)
         End If

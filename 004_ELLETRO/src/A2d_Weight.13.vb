@@ -58,10 +58,10 @@ Partial Public Class A2d_Weight
             LbLErrorMessage.Text = "Wait, please."
             txt_EffectiveRate_ErrMsg = LbLErrorMessage.Text
             ProgressBar_0_flag = True
-            Write_ELRELIO_WIM(cW20_AutoTransmitIinterval & st_limit & vbCr, "20", LBLWork, "0", s_new_value)
+            Write_LCIC_WIM(cW20_AutoTransmitIinterval & st_limit & vbCr, "20", LBLWork, "0", s_new_value)
             If (s_new_value <> "") Then
                 ShowProgressBar_0(cSR200)
-                Read_ELRELIO_WIM(cR20_AutoTransmitIinterval, LBLWork, "00", s_new, "3")
+                Read_LCIC_WIM(cR20_AutoTransmitIinterval, LBLWork, "00", s_new, "3")
 
                 ShowProgressBar_0(cSR200)
                 If (s_new <> "") Then
@@ -86,7 +86,7 @@ Partial Public Class A2d_Weight
                     End If
 
                     ShowProgressBar_0(2500)
-                    Do_High_Speed_ELRELIO_WIM_Command("x", S)
+                    Do_High_Speed_LCIC_WIM_Command("x", S)
                     ShowProgressBar_0(cSR500)
                     txtEffectiveRate.ForeColor = System.Drawing.Color.Black
                     ProgressBar_0_flag = False
@@ -631,43 +631,11 @@ SelectSR:
 
     End Function
 
-    Public Function Do_New_Baudrate(ByVal port As Integer) As Boolean
-
-        'We cannot send new baudrate command for USB board 
-
-        If (sShortPortName.IndexOf("SCI port COM" & CStr(port)) >= 0) Then
-
-            ' Each call moves to the next baud rate index, so repeated calls cycle through the
-            ' rates until the board answers. Past index 7 the user is told, the index restarts at
-            ' 1, and False is returned.
-            New_Baudrate_Index = Get_Baudrate_Index(iBaudRateCur)
-            New_Baudrate_Index = New_Baudrate_Index + 1
-            If (New_Baudrate_Index > 7) Then
-                System.Windows.Forms.MessageBox.Show("Board does not respond." & vbLf & vbCr & _
-                " Try to reset the board, or" & vbLf & vbCr & _
-               " disconnect the board from PC's serial port and connect it to the PC's USB port.", "Communication problem", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
-
-                New_Baudrate_Index = 1
-
-                Return False
-            End If
-            iBaudRateCur = New_Baudrate_Value(New_Baudrate_Index)
-
-            If (New_Baudrate_Index <= 7) Then
-
-                Return True
-
-            End If
-        End If
-        ' USB and non-matching port names always return False, with the baud rate unchanged.
-        Return False
-
-    End Function
     Private Sub ReadSPIBaudRate()
         Dim s_Baud As String
         Dim iBaud, iBaudRateCur2 As Integer
         Try
-            Read_ELRELIO_WIM(cR115BaudRate, LBLWork, "0", s_Baud, cD115BaudRate)
+            Read_LCIC_WIM(cR115BaudRate, LBLWork, "0", s_Baud, cD115BaudRate)
 
             If (IsNumeric2(s_Baud)) Then
                 ' The reply is parsed through Single, so "57600.0" is also accepted.
@@ -687,12 +655,12 @@ SelectSR:
             Else
                 ' A non-numeric reply or an exception writes 115200 to the board before assuming
                 ' it.
-                Write_ELRELIO_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", s_Baud)
+                Write_LCIC_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", s_Baud)
                 iBaudRateCurBrd = 115200  ' We use the Max Baudrate
             End If
 
         Catch ex As Exception
-            Write_ELRELIO_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", s_Baud)
+            Write_LCIC_WIM(cW115BaudRate & CStr(115200) & vbCr, "115", LBLWork, "0", s_Baud)
             iBaudRateCurBrd = 115200  ' We use the Max Baudrate
 
         End Try

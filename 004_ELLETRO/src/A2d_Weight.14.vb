@@ -145,7 +145,6 @@ Partial Public Class A2d_Weight
     End Sub
 
     '------------------------------------------------------------
-    Friend m_ELRELIOPort As Integer
     '------------------------------------------------------------
     Private Const cSR500 As Integer = 500
     Private Const cB__SR000800 As Integer = 65
@@ -166,7 +165,7 @@ Partial Public Class A2d_Weight
         '---------------------------------------------------------
 
         Dim y As Integer = 0
-        ' Probes the port in m_ELRELIOPort at iBaudRateCur until it gets one of these results. It
+        ' Probes the port in m_LCICPort at iBaudRateCur until it gets one of these results. It
         ' returns "UserStoppedAddScan" when the stop flag is set and "RS232adr0" for a reply from
         ' address 0. It returns the raw reply when that contains "*". It returns an empty string
         ' on manual selection or once the retries and baud fallback give up.
@@ -197,7 +196,7 @@ Restart_Scan:
             " to change Port and/or Baud Rate manually.")
 
             '-----------------------------------------------------
-            m_CommPort.Open(m_ELRELIOPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             m_offset = 1
             ' y restarts at 1 on every reopen, which renews the timeout resend budget and makes
             ' ":999" the first request.
@@ -331,7 +330,7 @@ Send_Request:
                             If s.IndexOf("*") >= 0 Then
                                 Good_Address = True
                                 GlobalConsts.F_SEL_RS485Address.AddressesScanning(s)
-                                GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_ELRELIOPort)
+                                GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_LCICPort)
                                 Return s
                             Else
                                 ' ik0 is not cleared at Restart_Scan, so it counts failures across
@@ -412,7 +411,7 @@ Send_Request:
                                 ik0 = 0
                                 GoTo Restart_Scan
                             Else
-                                If Do_New_Baudrate(m_ELRELIOPort) Then
+                                If Do_New_Baudrate(m_LCICPort) Then
                                     ' Do_New_Baudrate bringing the rate to 9600 or below ends the
                                     ' scan with an empty result.
                                     If GlobalConsts.iBaudRateCur <= 9600 Then
@@ -471,7 +470,7 @@ Restart_Scan:
             GlobalConsts.F_SEL_RS485Address.LbLMsg.Text = ("Please, Wait...")
 
             '-----------------------------------------------------
-            m_CommPort.Open(m_ELRELIOPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             m_offset = 1
             s = ""
             fn = GlobalConsts.GetTickCount()
@@ -553,7 +552,7 @@ Restart_Scan:
                         If s.IndexOf("*") >= 0 Then
                             Good_Address = True
                             GlobalConsts.F_SEL_RS485Address.AddressesScanning(s)
-                            GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_ELRELIOPort)
+                            GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_LCICPort)
                             Return s
                         Else
                             ik0 = ik0 + 1
@@ -610,7 +609,7 @@ Restart_Scan:
                             ik0 = 0
                             GoTo Restart_Scan
                         Else
-                            If Do_New_Baudrate(m_ELRELIOPort) Then
+                            If Do_New_Baudrate(m_LCICPort) Then
                                 If GlobalConsts.iBaudRateCur <= 9600 Then
                                     Return ""
                                 End If
@@ -658,7 +657,7 @@ Restart_Scan:
             GlobalConsts.TotalAddressNumber = 0
             GlobalConsts.F_SEL_RS485Address.LbLMsg.Text = ("Please, Wait...")
 
-            m_CommPort.Open(m_ELRELIOPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             Dim s, l As String
 
             s = ""
@@ -744,7 +743,7 @@ PastCatchChwMode:
                     If s.IndexOf("*") >= 0 Then
                         Good_baudrate = True
                         GlobalConsts.F_SEL_RS485Address.AddressesScanning(s)
-                        GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_ELRELIOPort)
+                        GlobalConsts.F_SEL_PRT.Save_LastPort_Config(m_LCICPort)
                         Return s
                     Else
                         ' Continue While restarts the only While, reopening the port: two
@@ -784,7 +783,7 @@ PastCatchChwMode:
                 i0 = 0
 
                 If Good_baudrate = False Then
-                    If Do_New_Baudrate(m_ELRELIOPort) Then
+                    If Do_New_Baudrate(m_LCICPort) Then
                         If GlobalConsts.iBaudRateCur <= 9600 Then
                             Return ""
                         Else

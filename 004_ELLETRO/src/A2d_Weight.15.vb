@@ -56,11 +56,11 @@ loop_start:
         ' Each box not yet detected waits DelayPeriod ms. The loop also spaces the scan request
         ' and the read by up to 64 × 12 = 768 ms. Boxes are indexed 1 to 64.
         For i = 1 To 64
-            If Not CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).BackColor.Equals(ColChecked_And_Detected) Then
-                CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).BackColor = ColUnchecked
-                CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).Refresh()
+            If Not CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor.Equals(ColChecked_And_Detected) Then
+                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColUnchecked
+                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).Refresh()
                 Delay(DelayPeriod)
-                CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).BackColor = ColChecked_And_Not_Detected
+                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColChecked_And_Not_Detected
                 System.Windows.Forms.Application.DoEvents()
             End If
         Next
@@ -169,10 +169,10 @@ loop_start:
         Dim i As Integer
         Dim BackColorNeed As Color
         For i = sti To endi
-            BackColorNeed = CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).BackColor
+            BackColorNeed = CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor
             If Not BackColorNeed.Equals(ColChecked_And_Detected) Then
-                CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).BackColor = ColChecked_And_Not_Detected
-                CType(F_SEL_RS485Address.chkAddressList.Item(i), CheckBox).Refresh()
+                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColChecked_And_Not_Detected
+                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).Refresh()
             End If
 
         Next i
@@ -201,9 +201,9 @@ Start:
                     ' ci2 stops parsing without a mark.
                     If iaddr >= ci2 Then
                         FixUnExistAddressess(ci2, iaddr)
-                        CType(F_SEL_RS485Address.chkAddressList.Item(iaddr), CheckBox).BackColor = ColChecked_And_Detected
-                        F_SEL_RS485Address.chkAddressList.Item(iaddr).Checked = True
-                        CType(F_SEL_RS485Address.chkAddressList.Item(iaddr), CheckBox).Enabled = False
+                        CType(F_SEL_RS485Address.chkAddressList(iaddr), CheckBox).BackColor = ColChecked_And_Detected
+                        F_SEL_RS485Address.chkAddressList(iaddr).Checked = True
+                        CType(F_SEL_RS485Address.chkAddressList(iaddr), CheckBox).Enabled = False
                         ' TotalAddressNumber counts this scan only. The label shows the highest
                         ' count from any scan.
                         TotalAddressNumber += 1
@@ -257,13 +257,13 @@ Start:
         ' Address 0 means not RS485, so the menu is left as it is.
         If GlobalConsts.iFirstRS485Address = 0 Then Exit Sub  '11.03/09  default is 0 (not RS485)
         For i = 0 To 63
-            If Not (MenuItem64.Item(i) Is Nothing) Then
-                MenuItem64.Item(i).Enabled = FT
+            If Not (MenuItem64(i) Is Nothing) Then
+                MenuItem64(i).Enabled = FT
             End If
         Next i
         ' The first RS485 address's item (index address - 1) stays disabled whatever FT is, so
         ' iFirstRS485Address must be 1 to 64 here.
-        MenuItem64.Item(iFirstRS485Address - 1).Enabled = False
+        MenuItem64(iFirstRS485Address - 1).Enabled = False
 
     End Sub
 
@@ -832,25 +832,5 @@ Start:
         Frm_LineAlgoritm.Show()
 
     End Sub
-    Private Function Get_Baudrate_Index(ByVal iBR_XXXXXX As Integer) As Integer
-
-        ' Index 0 is 115200 and index 4 is 19200. Any other rate calls DoStop and returns
-        ' New_Baudrate_Index unchanged.
-        Select Case iBR_XXXXXX
-            Case 19200
-                New_Baudrate_Index = 4
-            Case 28800
-                New_Baudrate_Index = 3
-            Case 38400
-                New_Baudrate_Index = 2
-            Case 57600
-                New_Baudrate_Index = 1
-            Case 115200
-                New_Baudrate_Index = 0
-            Case Else
-                DoStop()
-        End Select
-        Return New_Baudrate_Index
-    End Function
 
 End Class

@@ -347,7 +347,7 @@ Partial Public Class A2d_Weight
 
     End Sub
 
-    Private Sub AxMSComm1_OnComm(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AxMSComm1_OnComm(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxMSComm1.OnComm
 
         Select Case AxMSComm1.CommEvent
 

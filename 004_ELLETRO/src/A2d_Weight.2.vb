@@ -10,7 +10,7 @@ Partial Public Class A2d_Weight
     Dim iFlag_Work_In_Wim_mode As Integer = 0
     Dim Flag_WgtInDataLogGraphOutOfRange As Boolean = False
     Dim Flag_Do_SimDots As Boolean = False
-    Dim Flag_Locked_Forever As Boolean = False
+    Friend Flag_Locked_Forever As Boolean = False
     Dim i_RS485_address_Min As Integer = 0
     Dim i_RS485_address_Max As Integer = 64
     Dim Flag_Version_APPL As Boolean = False
@@ -30,10 +30,10 @@ Partial Public Class A2d_Weight
     Dim C_unit As String = Chr(176) & "C" 'string with unit sumbol in it
     Dim Total_History_Start As Integer = 0
     Dim Total_History_Time_ms As Integer = 0
-    Dim sLastSampleValue As String = ""
+    Friend sLastSampleValue As String = ""
     Dim iAntiSpikeIndex As Integer = 0
-    Dim Flag_Correct_TemperaratureFactor As Boolean = False
-    Dim FlagDataLoggerParameters_Closing As Boolean = False
+    Friend Flag_Correct_TemperaratureFactor As Boolean = False
+    Friend FlagDataLoggerParameters_Closing As Boolean = False
     Dim iCalib_SerialNumber(4) As Long
     Dim iCalib_SerialNumberR(4) As String
     Dim iCalib_SerialNumberW(4) As String
@@ -45,15 +45,15 @@ Partial Public Class A2d_Weight
     Dim sFL_RT_Name2 As String = "RT_Name.txt"
     Dim UserWantToCloseMDIf As Boolean = False
     Dim GlobalStop As Boolean = False
-    Dim GraphFormExistsFlag As Boolean = False
+    Friend GraphFormExistsFlag As Boolean = False
     Dim GraphFormExistsFlagFlag As Boolean = False
 
     Dim sLog_Also_Temperature_Max As String = "1"
     Dim sLog_Also_Temperature_Min As String = "0"
     Dim sLog_Also_Temperature_Def As String = "1"
 
-    Dim sTemperatureSumpFactor_Max As String = cD_A_O_MaxWeight
-    Dim sTemperatureSumpFactor_Min As String = "0"
+    Friend sTemperatureSumpFactor_Max As String = cD_A_O_MaxWeight
+    Friend sTemperatureSumpFactor_Min As String = "0"
     Dim sTemperatureSumpFactor_Def As String = "100"
 
     Dim sGraphHeight4Win7_Max As String = cSR300
@@ -62,7 +62,7 @@ Partial Public Class A2d_Weight
     ''' the bounds, since text order puts "1000" before "150".
     ''' </summary>
     Dim sGraphHeight4Win7_Min As String = 150
-    Dim sGraphHeight4Win7_Def As String = 240
+    Friend sGraphHeight4Win7_Def As String = 240
     Dim iScreen_Shot_Size As Integer = cSR2000
     Dim i_MaxActivateAutoMode_A_O As Integer = 1, i_MinActivateAutoMode_A_O As Integer = 0
     Dim iProgressBAR_Save_Delay As Integer = 50 'delay for progress bar is 50 ms
@@ -77,10 +77,10 @@ Partial Public Class A2d_Weight
     Dim sErrorsFile_txt As String = "ErrorsFile.txt"
     Dim iA2DFile As Integer = 1
     Dim Flag_Scan_IOWA2DAOT As Integer = 0
-    Dim Ziro_Flag As Boolean = False
+    Friend Ziro_Flag As Boolean = False
     Dim Ziro_Success_Flag As Boolean = False
     Dim CalibZiro_Flag As Boolean = False
-    Dim New_Ziro_Flag As Boolean = False
+    Friend New_Ziro_Flag As Boolean = False
     ''' <summary>
     ''' Visual Basic sizes an array by its upper bound, so this one has exactly cB__SR000800 items,
     ''' indices 0 to cB__SR000800 - 1.
@@ -152,7 +152,7 @@ Partial Public Class A2d_Weight
     Dim Serial_Number(255) As String
     Dim PortType As String = "COM"
     Dim CommunicationStatus As Boolean = False
-    Dim Start_FastMode_Flag As Boolean = False
+    Friend Start_FastMode_Flag As Boolean = False
     Dim Flag_Start_Button As Boolean = False
     Dim Flag_Start_By_IN_Thresh As Boolean = False
     Dim Stop_Flag As Boolean = False
@@ -171,12 +171,12 @@ Partial Public Class A2d_Weight
     ''' <summary>
     ''' 20001 slots, indices 0 to 20000; iRd below has 2001.
     ''' </summary>
-    Dim rd(20000) As String
+    Friend rd(20000) As String
     Dim iRd(2000) As String
     ''' <summary>
     ''' Holds the moment the form object was created, not the moment any start button is pressed.
     ''' </summary>
-    Dim StartDateTime As DateTime = Now
+    Friend StartDateTime As DateTime = Now
     Dim iStatus_Threshold As Integer = ciStatus_Before_IN_Threshold
     Dim ic As Long = 0
     Dim iT As Integer = 1
@@ -184,12 +184,12 @@ Partial Public Class A2d_Weight
     Dim sUsersNotesTooLong As String = ""
     Dim iFlag_Show_Details4Garlevik As Integer = 0
     Dim ContainerIntegration As Integer = 1
-    Dim iBufferSize As Integer = 0
+    Friend iBufferSize As Integer = 0
     ''' <summary>
     ''' 5001 slots, indices 0 to 5000.
     ''' </summary>
-    Dim fWgtBuffer(5000) As Single
-    Dim iReadBufferSize As Integer = 0
+    Friend fWgtBuffer(5000) As Single
+    Friend iReadBufferSize As Integer = 0
     Dim PrevLastWheel As Integer = 0
     Dim iBufferConter As Integer = 0
     Dim Flag_ContainerCase As Boolean = False

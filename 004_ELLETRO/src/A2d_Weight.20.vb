@@ -65,6 +65,11 @@ Partial Public Class A2d_Weight
             End If
 
             Do_Output()
+            ' The "Save to board" of the effective rate's context menu only raises this flag.
+            If Save2BoardEffectleRate_Flag Then
+                Save2BoardEffectleRate_Flag = False
+                Save2BoardEffectleRate()
+            End If
 
             If Flag_Apllication_Send_to_board_Hello = True Then
                 Do_High_Speed_LCIC_WIM_Command("/", sDataReceived)

@@ -184,6 +184,12 @@ Partial Public Class A2d_Weight
                 End If
             Loop
             SeekCrazySituation("Activated: 11")
+            ' On an RS-485 bus, right-clicking the current reading offers the addresses the scan
+            ' found.
+            If (iFirstRS485Address > 0) Then
+                CreateItemsForConMenu()
+                GrCurrentReading.ContextMenu = ContextMenuSelectAddress
+            End If
             Me.BringToFront()
             F_SEL_PRT.WindowState = FormWindowState.Minimized
             iBaudRateCur = iBaudRateCur

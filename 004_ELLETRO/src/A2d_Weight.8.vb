@@ -13,7 +13,6 @@ Partial Public Class A2d_Weight
 
     Private Const cSR5000 As Integer = 5000   '5 sec
 
-    Private Const cMaxLoadApplied As Single = 150000
 
 
     Private Const cFastModeBlockSize As Integer = 20000
@@ -22,7 +21,7 @@ Partial Public Class A2d_Weight
     '*******************************************************************
     'Start: Make A2D folder if neccessary
     '*******************************************************************
-    Private Sub SaveToFileOriginal(ByVal Continuation_ms As Integer)
+    Friend Sub SaveToFileOriginal(ByVal Continuation_ms As Integer)
         Dim j As Long
         Dim nLineStart As Long
         Dim f_num As Integer

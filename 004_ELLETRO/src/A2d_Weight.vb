@@ -110,7 +110,6 @@ Partial Public Class A2d_Weight
     Dim txtSerialNumber_Text As String
     Dim Stability As Double
     Const Show_frequency As Integer = 10
-    Dim Min_A2D As Long   'FF
     Dim Cur_A2D As Long
     Dim Stability_Flag As Boolean
     Dim iError_counter As Integer
@@ -200,7 +199,6 @@ Partial Public Class A2d_Weight
     Private iScreen_Shot_index As Integer
     Private iScreen_Shot_Counter As Integer
 
-    Const cfInitWgt_for_screenShot As Single = -99999
 
 
     Private iGraphSelectedRange As Integer
@@ -210,7 +208,6 @@ Partial Public Class A2d_Weight
 
 
     Public i_ActivateAutoMode_A_O As Integer
-    Public i_MinActivateAutoMode_A_O As Integer
 
     ''' <summary>
     ''' Every board command is the letter R or W, a parameter number and a carriage return, and each
@@ -316,7 +313,6 @@ Partial Public Class A2d_Weight
     Const cMaxEffectiveRate As Single = 17578
     Const cMinEffectiveRate As Single = 100
 
-    Dim iMinEffectiveRate As Single
 
     Dim New_Baudrate_counter As Integer
     Private gCuREffectiveRate As Integer
@@ -502,36 +498,22 @@ Partial Public Class A2d_Weight
 
     Const csPerhaps_card_was_reset As String = "Perhaps card was reset"
 
-    Dim iMaxAutoStop As Integer
 
 
-    Private oldest_index_spk As Byte
     Private Const cFilter_buffer_size_spk As Byte = 3
     Dim StartSpikeFilter_Flag As Boolean
 
-    Private samples_spk As Single()
     Private adc_filtered_previous_spk As Single
     Private adc_filtered_spk As Single
 
     Private LastValue As Single
     Private MaxStartSpike As Single
     Private MinStartSpike As Single
-    Private Const DeltaSpikeFactor As Single = 20
-    Private SpikeCounter As Integer
-    Private StartSpikeSum As Single
 
     Dim PrevLbLNext_Text As String
 
     Dim cExErrorTimeOutCounter As Integer
 
-    Const csBoard_isBuzy_by_another_Application As String = "Probably the board is busy by another application."
-    Const csClick_Stop_to_run_other_appl As String = "Click 'Suspend' to run another application using the LCIC-WIM board."
-    ''' <summary>
-    ''' These messages name the buttons 'Suspend' and 'Resume' in literal text. If csStop or csCont
-    ''' change, these messages have to change with them.
-    ''' </summary>
-    Const csClick_Cont_to_reconnect_this_appl As String = "Click 'Resume' to reconnect this application to the board." + vbCr + _
-                                                          "Be sure that the board is not busy by another application!"
 
     Dim Port_Stop_Flag As Boolean
     Dim Port_Cont_Flag As Boolean
@@ -576,11 +558,6 @@ Partial Public Class A2d_Weight
     Const ciDecimatorMin As Integer = 1
     Const ciDecimatorMax As Integer = 1000
 
-    ''' <summary>
-    ''' vbCrLf splits each caption onto two lines.
-    ''' </summary>
-    Const cHide_I_O As String = "Hide" + vbCrLf + "I / O"
-    Const cShow_I_O As String = "Show" + vbCrLf + "I / O"
 
     ''' <summary>
     ''' cAppVersion_M2 and cAppVersion hold the same text, and both start with cAppVersionOnly. A
@@ -621,11 +598,9 @@ Partial Public Class A2d_Weight
 
     Dim MaxLoadApplied_is_too_big_Flag As Boolean
     Dim High_Speed_Mode_Flag As Boolean
-    Dim gCard_Timer_value_ms2 As Double
+    Friend gCard_Timer_value_ms2 As Double
     Dim Actual_High_Mode_Rate_Readings_per_sec As Integer
 
-    Dim Prev_Input_Status_String As String
-    Dim Prev_Output_Status_String As String
 
     Dim SentString As String
     Dim AnalogOutput_Flag As Boolean
@@ -645,20 +620,19 @@ Partial Public Class A2d_Weight
     Dim Timer_counter As Integer
     Dim me_H_without_I_O As Single
     Dim me_H_with_I_O As Single
-    Dim End_Reading_Flag As Boolean
     Dim NewResolution_Index As Integer
     Dim fCurMaximumLoad As Single
     Dim fCurResolution As Single
     Dim f10CurResolution As Single
     Dim fDeltaFactorResolution As Single
 
-    Dim sCard_version As String
+    Friend sCard_version As String
     Dim Detected_Driver As String
 
     Dim NumDevs As Integer
     Dim LCIC_WIM_CurrentResponse As String
 
-    Dim AutoStop_Time As Integer
+    Friend AutoStop_Time As Integer
 
     Dim LastPath As String
     Dim AutoFileName As String
@@ -681,13 +655,13 @@ Partial Public Class A2d_Weight
 
     Dim ArrWGT_ForHistoryFile() As String
     Dim ArrTimeForHistoryFile() As String
-    Dim CurIndex As Long
+    Friend CurIndex As Long
     Dim CurTotalIndex As Long
 
-    Dim LastIndex As Long
+    Friend LastIndex As Long
     Dim m_strMinWgtIN As String
     Dim m_strMinWgtOUT As String
-    Dim EndDateTime As Date
+    Friend EndDateTime As Date
     Dim A2D_WGT_Flag As Boolean
 
     Private NumberOf_Wgt As Integer 'for A2D_WGT_Stat() procedure

@@ -398,7 +398,7 @@ do_LCIC_Port_USB_case:
 
     End Sub
     Private Sub CommunicationTest2(ByVal s As String)
-        Dim test As DialogResult = MessageBox.Show("Card not connected. Do you wish terminate application? " & s, CommonMessages.cAttention, MessageBoxButtons.YesNo, MessageBoxIcon.Information, ciFilter_Max)
+        Dim test As DialogResult = MessageBox.Show("Card not connected. Do you wish terminate application? " & s, CommonMessages.cAttention, MessageBoxButtons.YesNo, MessageBoxIcon.Information, CType(ciFilter_Max, MessageBoxDefaultButton))
 
         If test = DialogResult.Yes Then
             End_Application()        ' 4-29-2013

@@ -88,7 +88,7 @@ Partial Public Class FrmTORLATOS
                 txtControl.BackColor = Color.Yellow
                 txtControl.Text = defaultValue
                 If ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW Then
-                    ParamLockPW.FLag_TMP_Save_Board = True
+                    ParamLockPW.FLag_TMP_Save_Board2 = True
                     Get_Right_To_Save()
                 End If
                 Write_LCIC_WIM(sDefaultW, txtControl, sResponseFormat, sResponse)

@@ -114,7 +114,7 @@ Partial Public Class FrmTORLATOS
             StoxXXX_F = StoxXXX_F & sWhAt_To_do
             Dim Result As DialogResult
             Result = MessageBox.Show(StoxXXX_F, cAttention, MessageBoxButtons.YesNo, _
-             MessageBoxIcon.Exclamation, ciFilter_Max)
+             MessageBoxIcon.Exclamation, CType(ciFilter_Max, MessageBoxDefaultButton))
             Me.Refresh()
             Update_PW_Timeout()
             If Result = DialogResult.Yes Then

@@ -249,18 +249,18 @@ Partial Public Class FrmTORLATOS
         Call Control_KeyUp(e)
     End Sub
 
-    Private Sub GrPortName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub GrPortName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GrPortName.KeyDown
         Call ParamLockPW.Update_PW_Timeout()
 
 
     End Sub
 
-    Private Sub GrPortName_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GrPortName_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GrPortName.MouseMove
         Cursor_Xb = e.X
         Cursor_Yb = e.Y
     End Sub
 
-    Private Sub GrPortName_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GrPortName_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrPortName.MouseLeave
         ' A value of -1 marks the cursor as outside GrPortName.
         Cursor_Xb = -1
         Cursor_Yb = -1

@@ -727,7 +727,7 @@ Partial Public Class FrmTORLATOS
             New_SampRate_Flag = True
             ' The temporary save right is granted only with the correct parameter password.
             If ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW Then
-                ParamLockPW.FLag_TMP_Save_Board = True
+                ParamLockPW.FLag_TMP_Save_Board2 = True
             End If
 
             Me.BringToFront()
@@ -757,11 +757,13 @@ Partial Public Class FrmTORLATOS
 
     Private Sub MenuBR19200_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR19200.Click
         Check_menu_Baudrate(sender)
+        New_Baudrate = sender
 
     End Sub
 
     Private Sub MenuBR38400_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR38400.Click
         Check_menu_Baudrate(sender)
+        New_Baudrate = sender
 
     End Sub
 
@@ -772,14 +774,17 @@ Partial Public Class FrmTORLATOS
 
     Private Sub MenuBR115200_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR115200.Click
         Check_menu_Baudrate(sender)
+        New_Baudrate = sender
 
     End Sub
 
     Private Sub MenuBR230400_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Check_menu_Baudrate(sender)
+        New_Baudrate = sender
     End Sub
     Private Sub MenuBR28800_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR28800.Click
         Check_menu_Baudrate(sender)
+        New_Baudrate = sender
     End Sub
     Private Sub SaveNewBaudrate2Board(ByVal NewBaudRate As Integer)
         Dim iCurrentBaudrate As Integer

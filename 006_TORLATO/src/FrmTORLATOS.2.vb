@@ -13,9 +13,9 @@ Partial Public Class FrmTORLATOS
     ''' State for the settings window. Each pair of _Min/_Max fields below holds the allowed range
     ''' for the matching setting on the board.
     ''' </summary>
-    Private FlagUpdate_simData As Boolean = False
-    Private NumberOfpoints_simData As Integer = 0
-    Private Flag_Locked_Forever As Boolean = False
+    Friend FlagUpdate_simData As Boolean = False
+    Friend NumberOfpoints_simData As Integer = 0
+    Friend Flag_Locked_Forever As Boolean = False
     Private Flag_Do_DefaultParam As Boolean = False
     Private Prev_Name_Suspend_Resune As String = ""
     Private Curr_Name_Suspend_Resune As String = ""
@@ -24,10 +24,10 @@ Partial Public Class FrmTORLATOS
     Private iFlag_SaveToBoardStarted As Integer = 0
     Private sFull_Library_File_name As String = ""
     Private Flag_frm_Output4_BringToFront As Boolean = False
-    Private Flag_Are_Data_Changed As Boolean = False
-    Private Flag_Before_OUTPUT4_Formload As Boolean = False
+    Friend Flag_Are_Data_Changed As Boolean = False
+    Friend Flag_Before_OUTPUT4_Formload As Boolean = False
     Private iCommunication_Error_Counter As Integer = 0
-    Private Flag_Show_Password_window_by_CtrL_P As Boolean = False
+    Friend Flag_Show_Password_window_by_CtrL_P As Boolean = False
     Private Flag_Apllication_Send_to_board_Hello As Boolean = False
     Private sTTT_AfterBoardReset_runs As String = ""
     Private Flag_Do_txt_enabled As Boolean = False
@@ -61,7 +61,7 @@ Partial Public Class FrmTORLATOS
     ''' VB gives the upper bound here, not the length, so this array has 5001 elements (indices 0 to
     ''' 5000).
     ''' </summary>
-    Private bReadAfterSave_Flag(5000) As Byte
+    Friend bReadAfterSave_Flag(5000) As Byte
     Private fAuto_Stop_Time_sec As Single = 0.0F
     ''' <summary>
     ''' This lower limit takes whatever value cD_ExpectedSpeed holds, so changing that constant
@@ -72,8 +72,8 @@ Partial Public Class FrmTORLATOS
     Private fBlockSize As Single = 0.0F
     Private fBlockSize_min As Single = 0.0F
     Private fBlockSize_max As Single = 50000.0F
-    Private Flag_Save_Correction_Factor_table As Boolean = False
-    Private Flag_Save_SimDots_table As Boolean = False
+    Friend Flag_Save_Correction_Factor_table As Boolean = False
+    Friend Flag_Save_SimDots_table As Boolean = False
     ''' <summary>
     ''' The bound comes from cMin_ExpectedSpeed, so it follows any change to that constant.
     ''' </summary>
@@ -93,9 +93,9 @@ Partial Public Class FrmTORLATOS
     Private fProgressBarDeltaValue As Single = 1.0F
     Private Flag_Create_Output4_Form As Boolean = False
     Private Flag_Output4_Form_is_open2 As Boolean = False
-    Private Flag_User_is_Closing_Output4Form As Boolean = False
+    Friend Flag_User_is_Closing_Output4Form As Boolean = False
     Private Flag_Read_Sensors_parameters As Boolean = False
-    Private Flag_Save_To_Board_Sensors_parameters As Boolean = False
+    Friend Flag_Save_To_Board_Sensors_parameters As Boolean = False
     Private iProgressBAR_Save_Delay As Integer = 50
     Private cDefaultValueBackColor As System.Drawing.Color = System.Drawing.Color.YellowGreen
     Private sA2DFile As String = "sA2DFile.txt"
@@ -139,7 +139,7 @@ Partial Public Class FrmTORLATOS
     ''' </summary>
     Private fStableDeltaWeightMin As Single = 0.00001F
     Private fStableDeltaWeightMax As Single = 100000.0F
-    Private fMaximumLoad As Single = 10000.0F
+    Friend fMaximumLoad As Single = 10000.0F
     Private RS485address_Flag As Boolean = False
     Private iNewSamplingRate As Integer = 0
     Private New_SampRate_Flag As Boolean = False
@@ -315,11 +315,11 @@ Partial Public Class FrmTORLATOS
     Private StabilizationStatus As Integer = 0
     Private iCalibZero As Integer = 0
     Private fCalibGain As Single = 0.1234F
-    Private Read_Simulator_Param_Flag As Boolean = False
-    Private Save_Simulator_Param_Flag As Boolean = False
+    Friend Read_Simulator_Param_Flag As Boolean = False
+    Friend Save_Simulator_Param_Flag As Boolean = False
     Private DefaultParamFlag As Boolean = False
     Private toolTip1 As New System.Windows.Forms.ToolTip
-    Private toolTip_Big As New System.Windows.Forms.ToolTip
+    Friend toolTip_Big As New System.Windows.Forms.ToolTip
     Private iFlag_txtError As Integer = 0
     Private bFlag_toAllowToDoNewMemTest As Boolean = False
     Private Flag_Default_baudrate As Boolean = False

@@ -175,7 +175,7 @@ Partial Public Class FrmTORLATOS
 
     End Sub
 
-    Private Sub ChkAuto2Tare_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChkAuto2Tare_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAutoZeroAct.Click
         ' Ignores clicks until the form has been activated.
         If Not Activated_form_Flag Then Return
         ParamLockPW.Update_PW_Timeout()

@@ -176,7 +176,7 @@ ByVal sDefaultValue As String, ByVal sReadFormat As String)
             If (sTmp.IndexOf("-1.797693e+308") > 0) Then
                 ' Maybe the param is not saved. Save the default.
                 If (ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW) Then
-                    ParamLockPW.FLag_TMP_Save_Board = True
+                    ParamLockPW.FLag_TMP_Save_Board2 = True
                     Get_Right_To_Save()
                 End If
                 K = "W" & iAddress.ToString() & vbCr
@@ -359,8 +359,10 @@ Try_1_more_time:
     End Sub
 
     Private Sub Save2Board_FILL_OUTPUT4_Parameters()
+        ' OUTPUT4 refuses to close while its parameters are being saved.
+        SaveToBoard_OUTPUT4_Flag = True
         frm_Output4.BringToFront()
-        ParamLockPW.FLag_TMP_Save_Board = True
+        ParamLockPW.FLag_TMP_Save_Board2 = True
         Get_Right_To_Save()
         If_fParam_is_New_Then_Save_to_Board(frm_Output4.txtOutput4onAfterEndFiLL, frm_Output4.iOutput4onAfterEndFiLL, "W1080" & vbCr)
         If_fParam_is_New_Then_Save_to_Board(frm_Output4.txtDelay_before_picking_up_the_Result, frm_Output4.iDelay_before_picking_up_the_Result, "W309" & vbCr)
@@ -368,6 +370,7 @@ Try_1_more_time:
         If_fParam_is_New_Then_Save_to_Board(frm_Output4.txtOutp4FlashesIfScaleIsEmpty_X_ms, frm_Output4.iOutp4FlashesIfScaleIsEmpty_X_ms, "W1116" & vbCr)
         ' Reads back after saving so the boxes and stored values show what the board holds.
         Read_FILL_OUTPUT4_Parameters()
+        SaveToBoard_OUTPUT4_Flag = False
 
         frm_Output4.BringToFront()
     End Sub

@@ -182,7 +182,7 @@ Partial Public Class FrmTORLATOS
     If dr = vbYes Then
       New_baudRate_Flag = True
       ' A rate change is saved to the board only while the correct password is active.
-      If Flag_PARAM_LOCK_CORRECT_PW Then FLag_TMP_Save_Board = True
+      If Flag_PARAM_LOCK_CORRECT_PW Then FLag_TMP_Save_Board2 = True
     Else
       ' If the change is declined, BaudRateSender keeps the previously chosen item.
       Exit Sub
@@ -390,19 +390,19 @@ Partial Public Class FrmTORLATOS
   ''' handshake, and the save right is dropped.
   ''' </summary>
   Sub Get_Right_To_Save()
-    If FLag_TMP_Save_Board Then
+    If FLag_TMP_Save_Board2 Then
       If FLag_Version_Before_Param_Locked Then
-        FLag_TMP_Save_Board = False
+        FLag_TMP_Save_Board2 = False
         Exit Sub
       End If
-      If iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.OpenForParameters Then
+      If iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.OpenForParameters Or iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.Open Then
         Dim sError As String
         Dim iDel As Integer
         Dim Flag_Check_loop As Boolean = True
         Do
           Do_High_Speed_LCIC_WIM_Command("{", sError)
           If sError.IndexOf("{" + vbCr) >= 0 Then
-            FLag_TMP_Save_Board = False
+            FLag_TMP_Save_Board2 = False
             Exit Sub
           Else
             iDel += 1

@@ -577,7 +577,7 @@ Partial Public Class FrmTORLATOS
             MenuLang(k).Index = j
             j = j + 1
 
-            sLang = CommonMessages.LangDirs(k).Replace(CommonMessages.sLangDir, "")
+            sLang = IO.Path.GetFileName(CommonMessages.LangDirs(k))
             ' Invalid entries are shown as "=====" and disabled. Select_Lang uses that text to
             ' keep them disabled.
             If sLang = CommonMessages.sInvalid_Lang Then

@@ -90,7 +90,7 @@ Partial Public Class FrmTORLATOS
     ''' </summary>
     Private Sub SetToDefaultParameters()
         FLAG_Save_Default_Parameters = True
-        FLag_TMP_Save_Board = True
+        FLag_TMP_Save_Board2 = True
         If Not frm_CorrFactorTable2 Is Nothing Then frm_CorrFactorTable2.Close()
     End Sub
 

@@ -9,7 +9,6 @@ Imports System.IO.Ports
 Partial Public Class FrmTORLATOS
     Inherits System.Windows.Forms.Form
 
-    Const Do_DefaultParam$ = "Do_DefaultParam"
 
 
 
@@ -166,6 +165,11 @@ A601:
 A999:
         F_SEL_PRT.Top = 0
         F_SEL_PRT.Left = 480
+        ' The texts of the language Lang.txt names (LANGS folder), once the port and RS-485 forms
+        ' they also name exist.
+        Do_Langs()
+        ' The RS-485 address menu lists the addresses the scan found.
+        If iFirstRS485Address > 0 Then CreateItemsForConMenu()
 
         LbLBaudRate.Text = iBaudRateCur
         LbLShortPortName.Text = sShortPortName

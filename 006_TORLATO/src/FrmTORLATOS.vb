@@ -100,8 +100,8 @@ Partial Public Class FrmTORLATOS
     ''' <summary>
     ''' These buttons are numbered like Filling_By_Weight (1) and Filling_By_Time (2).
     ''' </summary>
-    Private WithEvents _OptFillingBy_1 As System.Windows.Forms.RadioButton
-    Private WithEvents _OptFillingBy_2 As System.Windows.Forms.RadioButton
+    Friend WithEvents _OptFillingBy_1 As System.Windows.Forms.RadioButton
+    Friend WithEvents _OptFillingBy_2 As System.Windows.Forms.RadioButton
     Friend WithEvents txtExpectedSpeed As System.Windows.Forms.TextBox
     Friend WithEvents LbLUnitExpectedSpeed As System.Windows.Forms.Label
     Friend WithEvents LbLExpectedSpeed As System.Windows.Forms.Label
@@ -832,7 +832,7 @@ Partial Public Class FrmTORLATOS
 #Region " 10->Light_in_weigh.  Read before save parameters from Circuit Board "
 
 
-    Private WithEvents btnMore As System.Windows.Forms.Button
+    Friend WithEvents btnMore As System.Windows.Forms.Button
 #End Region
 
 

@@ -110,9 +110,10 @@ Public Class Frm_Analog_Output
 
 
     Private Sub Frm_Analog_Output_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
-        ' Activated fires each time the window regains focus, so the read is skipped once
-        ' bo_Analog_Output_Frm_is_Open is set.
-        If bo_Analog_Output_Frm_is_Open Then Exit Sub
+        ' Activated fires each time the window regains focus, so the read is skipped once the
+        ' first activation has done it (the window may be activated only after Show returns and
+        ' bo_Analog_Output_Frm_is_Open is set).
+        If Activated_form_Flag Then Exit Sub
         Application.DoEvents()
         Create_Coll_A_O()
         ' Do_txt_enabled does nothing until a read has completed. This first call therefore only
@@ -161,7 +162,7 @@ Public Class Frm_Analog_Output
         Flag_Before_Read_Board_A_O = True
         Flag_Read_Analog_Output_Parameters = False
         If Flag_PARAM_LOCK_CORRECT_PW Then
-            FLag_TMP_Save_Board = True
+            FLag_TMP_Save_Board2 = True
             Master_M_Form.Get_Right_To_Save()
         End If
         If Not Virtual_LCIC_Flag Then
@@ -405,7 +406,7 @@ Public Class Frm_Analog_Output
         Save_Board_A_O_Flag = True
         btnSaveToBoard_AO.Enabled = False 'the Back-up is full. So, disable this button
         If Flag_PARAM_LOCK_CORRECT_PW Then
-            FLag_TMP_Save_Board = True
+            FLag_TMP_Save_Board2 = True
         End If
     End Sub
 

@@ -21,7 +21,7 @@ Partial Public Class Lib_Settings
 
                 ' Only the bare file name is listed. btnDelete rebuilds the full path by adding
                 ' the same directory and a backslash.
-                Lst_bx_LibraryFiles.Items.Add(FName.Replace(GlobalConsts.Full_Library_Dir_name & "\", ""))
+                Lst_bx_LibraryFiles.Items.Add(IO.Path.GetFileName(FName))
             Next
             ' After reloading, nothing is selected, so no parameters are shown.
             GrBoxLibraryParameters.Visible = False
@@ -436,6 +436,23 @@ Partial Public Class Lib_Settings
             Case 3
                 txtSetpoint3.Visible = True
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' Shows the parameters of the file chosen in the list beside it; Delete and Confirm then act
+    ''' on that file.
+    ''' </summary>
+    Private Sub Lst_bx_LibraryFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lst_bx_LibraryFiles.SelectedIndexChanged
+        If Lst_bx_LibraryFiles.SelectedIndex < 0 Then Exit Sub
+        PrevSelectedIndex = CurSelectedIndex
+        CurSelectedIndex = Lst_bx_LibraryFiles.SelectedIndex
+        Dim FName As String = CType(Lst_bx_LibraryFiles.SelectedItem, String)
+        Dim iFL As Integer = FreeFile()
+        FileOpen(iFL, GlobalConsts.Full_Library_Dir_name & "\" & FName, OpenMode.Input)
+        Me.Width = LibForm_Width
+        Read_file_from_library(iFL, FName)
+        btnDelete.Enabled = True
+        btnSaveToBoard.Enabled = GrBoxLibraryParameters.Visible
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click

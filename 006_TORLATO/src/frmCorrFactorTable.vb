@@ -168,7 +168,7 @@ Public Class frmCorrFactorTable
             Master_M_Form.btnWeightCorrFactor.Enabled = False
             btnSave.Enabled = False
             If Flag_PARAM_LOCK_CORRECT_PW Then
-                FLag_TMP_Save_Board = True
+                FLag_TMP_Save_Board2 = True
             End If
 
         End If

@@ -522,7 +522,7 @@ TestOutput:
                 ' it is NOT neccesary to save a second time
                 'NOTE: This is the main initialize flag which is used to see if communication is OK for 
                 '       reading status for both Page1 and Page3.
-                FLag_TMP_Save_Board = True
+                FLag_TMP_Save_Board2 = True
             End If
         End If
 

@@ -212,7 +212,7 @@ Public Class frmSimDotsTable
             Master_M_Form.btnSimDots.Enabled = False
             btnSaveToBoard.Enabled = False
             SaveSimDots_table_to_File("S")
-            If ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW Then ParamLockPW.FLag_TMP_Save_Board = True
+            If ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW Then ParamLockPW.FLag_TMP_Save_Board2 = True
 
         End If
     End Sub

@@ -134,59 +134,59 @@ Public Class frmWimSimulator
     ''' read fills its box as "0.00" before the text is copied into the field.
     ''' </summary>
     Public Sub ReadFromBoard_Simulator_Param()
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Speed_Sim, _
                          txtSpeed_Sim_km_h, "0.00", Nothing, cD_Speed_Sim)
         ' CSng uses the current culture and throws if the box text is not a number. That stops the
         ' reads that follow.
         fSpeed_Sim_km_h = CSng(txtSpeed_Sim_km_h.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Wgt0_Sim, _
                          txtWeight0, "0.00", Nothing, cD_Wgt0_Sim)
         f_Wgt0_Sim = CSng(txtWeight0.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Time0_1_Sim, _
                          txtTime0_1_ms, "0.00", Nothing, cD_Time0_1_Sim)
         fTime0_1_ms = CSng(txtTime0_1_ms.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Wgt1_Sim, _
                          txtWeight1, "0.00", Nothing, cD_Wgt1_Sim)
         f_Wgt1_Sim = CSng(txtWeight1.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Time1_2_Sim, _
                          txtTime1_2_ms, "0.00", Nothing, cD_Time1_2_Sim)
         fTime1_2_ms = CSng(txtTime1_2_ms.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Wgt2_Sim, _
                          txtWeight2, "0.00", Nothing, cD_Wgt2_Sim)
         f_Wgt2_Sim = CSng(txtWeight2.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Time2_3_Sim, _
                          txtTime2_3_ms, "0.00", Nothing, cD_Time2_3_Sim)
         fTime2_3_ms = CSng(txtTime2_3_ms.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Wgt3_Sim, _
                          txtWeight3, "0.00", Nothing, cD_Wgt3_Sim)
         f_Wgt3_Sim = CSng(txtWeight3.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Time3_4_Sim, _
                          txtTime3_4_ms, "0.00", Nothing, cD_Time3_4_Sim)
         fTime3_4_ms = CSng(txtTime3_4_ms.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Wgt4_Sim, _
                          txtWeight4, "0.00", Nothing, cD_Wgt4_Sim)
         f_Wgt4_Sim = CSng(txtWeight4.Text)
 
-        GlobalConsts.Master_M_Form.Read_ELRELIO_WIM( _
+        GlobalConsts.Master_M_Form.Read_LCIC_WIM( _
                          cR_Time4_5_Sim, _
                          txtTime4_5_ms, "0.00", Nothing, cD_Time4_5_Sim)
         fTime4_5_ms = CSng(txtTime4_5_ms.Text)

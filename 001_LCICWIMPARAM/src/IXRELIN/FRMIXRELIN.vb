@@ -7,8 +7,7 @@ Imports System.Drawing
 Imports System.Convert
 Imports Microsoft.Win32
 
-Namespace Global.IXRELIN
-    Partial Public Class FrmIXRELIN
+    Partial Public Class FrmLCIC_WIM_PARAM
         Inherits System.Windows.Forms.Form
 #Region " Windows Form Designer generated code "
 
@@ -21,7 +20,7 @@ Namespace Global.IXRELIN
             FileFromBrowse = ""
             iFlag_End_Status = 0
             User_wants_to_Terminate_The_Process = False
-            sApplDir = ""
+            sApplDir = CurDir()
             sLibraryDir = ""
             sVersionName = ""
             ' The bound is inclusive: 2000 entries, indices 0 to 1999.
@@ -57,7 +56,7 @@ Namespace Global.IXRELIN
             iProgressBAR_Save_Delay = ci_MaxItemsLastGraph
             ' Inclusive bound: 121 entries, indices 0 to 120.
             iTime_SavetoBoard = New Integer(120) {}
-            m_ELRELIOPort = 0
+            m_LCICPort = 0
             fStableDeltaWeightMin = 0.00001F
             fStableDeltaWeightMax = 100000.0F
             f_AutoZero_TimeLimit_Min = fZERO
@@ -183,7 +182,7 @@ Namespace Global.IXRELIN
             iStartByInp1on_EndByInp2on_PC = 3
             iSendResultImmediatelly_PC = 4
             Activated_form_Flag = False
-            m_IsELRELIOFound = False
+            m_IsLCICFound = False
             cMaxNumberOfPorts = 255
             RealMaxNumberOfPorts = 255
             ' Upper bound ciFilter_Max - 1 gives exactly ciFilter_Max entries, indexed 0 to
@@ -362,56 +361,7 @@ Namespace Global.IXRELIN
 
         End Sub
 
-        ''' <summary>
-        ''' In a WithEvents field, assigning a new control detaches the Handles-clause handlers from
-        ''' the old control and attaches them to the new one.
-        ''' </summary>
-        Friend WithEvents GrCurWeight As System.Windows.Forms.GroupBox
-        Friend WithEvents LbLUnit As System.Windows.Forms.Label
-        Friend WithEvents LbLStabilityComments As System.Windows.Forms.Label
-        Friend WithEvents LbLStability As System.Windows.Forms.Label
-        Friend WithEvents LbLWeight As System.Windows.Forms.Label
-        Friend WithEvents GrCommunication As System.Windows.Forms.GroupBox
-        Friend WithEvents ChkWithPC As System.Windows.Forms.CheckBox
-        Friend WithEvents txtRS485address As System.Windows.Forms.TextBox
-        Friend WithEvents GrPortName As System.Windows.Forms.GroupBox
-        ''' <summary>
-        ''' Public rather than Friend, so this label is also reachable from outside the assembly.
-        ''' </summary>
-        Public WithEvents LbLShortPortName As System.Windows.Forms.Label
-        Friend WithEvents lblErrMessage As System.Windows.Forms.Label
-        Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
-        Friend WithEvents clstPorts As System.Windows.Forms.CheckedListBox
-        Friend WithEvents Timer1 As System.Windows.Forms.Timer
-        Friend WithEvents Cbx_Unit As System.Windows.Forms.ComboBox
-        Friend WithEvents CMenuItem1 As System.Windows.Forms.MenuItem
-        Friend WithEvents LBLWork As System.Windows.Forms.Label
-        Friend WithEvents LBLWork2 As System.Windows.Forms.Label
-        Friend WithEvents txtWork As System.Windows.Forms.TextBox
-        Friend WithEvents DLED_CurWgt As JalveVex.Win.Widgets.DigitalLED
-        Friend WithEvents btnSuspendResume As System.Windows.Forms.Button
-        Friend WithEvents LbLRS485_address As System.Windows.Forms.Label
-        Public WithEvents LbLBaudRate As System.Windows.Forms.Label
-        Friend WithEvents GrBaudrate As System.Windows.Forms.GroupBox
-        Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
-        Friend WithEvents LbLHeard As System.Windows.Forms.Label
-        Public WithEvents LbLResolution As System.Windows.Forms.Label
-        Friend WithEvents BtnDownloadParameters As System.Windows.Forms.Button
-        Friend WithEvents btnUploadParameters As System.Windows.Forms.Button
-        Friend WithEvents LbLSerialNumberD As System.Windows.Forms.Label
-        Friend WithEvents LbLCounterD As System.Windows.Forms.Label
-        Friend WithEvents LstBxParamFiles As System.Windows.Forms.ListBox
-        Friend WithEvents txtRemarks As System.Windows.Forms.TextBox
-        Friend WithEvents LbLRemarks As System.Windows.Forms.Label
-        Friend WithEvents Button1 As System.Windows.Forms.Button
-        Friend WithEvents LbLElectronBase As System.Windows.Forms.Label
-        Friend WithEvents PicBoard As System.Windows.Forms.PictureBox
-        Friend WithEvents PicRightToPC As System.Windows.Forms.PictureBox
-        Friend WithEvents PicLeftToBoard As System.Windows.Forms.PictureBox
-        Friend WithEvents GrLibrary As System.Windows.Forms.GroupBox
-        Friend WithEvents DigitalLED1 As JalveVex.Win.Widgets.DigitalLED
 #End Region
 
     End Class
 
-End Namespace

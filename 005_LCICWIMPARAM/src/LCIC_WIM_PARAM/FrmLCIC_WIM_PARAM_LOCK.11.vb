@@ -695,11 +695,12 @@ CheckResponse:
         For i = 0 To IistringNumbersArrayLength - 1
 
             currentString = Appl_Paths(i)
-            indexFound = currentString.LastIndexOf(strSymbols)
+            ' Key names are compared without case: the registry may keep them in lower case.
+            indexFound = currentString.LastIndexOf(strSymbols, StringComparison.OrdinalIgnoreCase)
             If indexFound > 0 Then
                 Appl_Path = currentString.Replace("|", "\")
                 If System.IO.File.Exists(Appl_Path) Then
-                    intEXE_File_Name = Appl_Path.LastIndexOf(temp)
+                    intEXE_File_Name = Appl_Path.LastIndexOf(temp, StringComparison.OrdinalIgnoreCase)
                     LengthAfterVversion = temp.Length
                     If intEXE_File_Name > 0 Then
 

@@ -12,9 +12,10 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
     Private Const gcCommon_Card_version As String = "LCIC-WIM/V"
     Private Const iMAX_PARAM As Integer = 2047
     Private Const ci_MaxItemsLastGraph As Integer = 50
+    ''' <summary>
+    ''' Also sets the message timer: 256 / 6.4 = 40.
+    ''' </summary>
     Private Const ciFilter_Max As Integer = 256
-    Private Const N_Flag_No As Integer = 10
-    Private Const N_Flag_N_Key As Integer = 11
     Private Const csClick_Stop_to_run_other_appl As String = "Click 'Suspend' to run another application using the LCIC-WIM board."
 
     Private Sub FrmLCIC_WIM_CHECK_WEIGHER_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -211,6 +212,12 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         LbLWeight.Width = DLED_CurWgt.Width
 
         Create_Coll()
+        ' On an RS-485 bus the form's context menu offers "RS485->n" for each board the address
+        ' form holds.
+        If iFirstRS485Address > 0 Then
+            CreateItemsForConMenu()
+            Me.ContextMenu = ContextMenuSelectAddress
+        End If
 
         Are_data_Invalid()
         Me.Top = 0

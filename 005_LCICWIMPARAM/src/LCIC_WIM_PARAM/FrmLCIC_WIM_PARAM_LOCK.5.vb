@@ -336,7 +336,7 @@ Next1:
                             If sCurResponse.IndexOf("mode") < 0 Then
                                 S = sCurResponse.Substring(0, Res - 1)
                                 If IsNumeric2(S) Then
-                                    sCurResponse = CStr(iATOD_read_time)
+                                    sCurResponse = S
 
                                 Else
                                 End If
@@ -571,6 +571,7 @@ Do_Application_Doevents:
         Else
             i = 1 'this if the length of receipt index less than or equal to 9
         End If
+        Dim iTrap As Integer = 0
         Do
             sResponse = ""
             ' this is the length of the string that will be taken form the  buffer""
@@ -579,12 +580,12 @@ Do_Application_Doevents:
             End If
             Dim lenth As Integer = sResponse.Length
             ' A reply that does not start with the record number is not accepted. One containing
-            ' "Cow" aborts the read with a message.
+            ' "Cow" aborts the read with a message. After N_Flag_No such replies the board is taken
+            ' out of a running mode.
             If sResponse.Substring(0, i) <> srecNum Then
                 System.Threading.Thread.Sleep(100)
                 Application.DoEvents()
-                Dim iTrap As Integer = sResponse.IndexOf("Cow")
-                If iTrap >= 0 Then
+                If sResponse.IndexOf("Cow") >= 0 Then
                     MessageBox.Show("Card is buzy in Cow-mode", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If

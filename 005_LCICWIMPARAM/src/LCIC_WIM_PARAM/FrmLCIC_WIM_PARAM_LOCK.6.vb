@@ -5,10 +5,6 @@ Imports System.Threading
 Namespace LCIC_WIM_PARAM
     Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         Inherits System.Windows.Forms.Form
-        ''' <summary>
-        ''' Progress units added per changed field; see Txt_box_Changed.
-        ''' </summary>
-        Const N_Flag_No As Integer = 1 * 10
 
 
         ''' <summary>

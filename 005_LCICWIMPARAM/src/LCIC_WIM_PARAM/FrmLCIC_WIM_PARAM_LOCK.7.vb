@@ -5,8 +5,6 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
 
     Private Const cA_RS485_address As Integer = 301 'Index of As_Dev_RS485_address_Menu_M10 - /301/ RS-485 address D3 
 
-    Private Const N_Flag_N_Key As Integer = N_Flag_No + 1
-
     Private Sub Add_Step_Show_ProgrBar(ByVal add_x As Integer)
         ' Both bars are clamped at Maximum; only the zast bar is hidden once full.
         If F_SEL_PRT.ProgressBar1.Value + add_x > F_SEL_PRT.ProgressBar1.Maximum Then

@@ -190,55 +190,6 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         MenuItem64(GlobalConsts.iFirstRS485Address - 1).Enabled = False
     End Sub
 
-    Public Function Exit_from_Fast_mode() As Boolean
-        Dim ret As Boolean = False
-        Dim i As Integer = 0
-        Dim comm_error_counter As Integer = 0
-
-        Dim str As String = ""
-
-        Do
-
-            GlobalConsts.m_CommPort.WriteCOM("x")
-
-            GlobalConsts.Delay(N_Flag_N_Key)
-
-            Try
-
-                i = GlobalConsts.m_CommPort.ReadCOM(25)
-
-                ' Returns True only when 1 to 24 characters arrive. No reply, or an exception
-                ' (which is logged), returns False without a retry.
-                If i > 0 Then
-                    str = GlobalConsts.m_CommPort.InputStreamString
-                    If i = 25 Then
-                        comm_error_counter = comm_error_counter + 1
-                        If comm_error_counter < 5 Then
-                            GlobalConsts.Delay(22)
-                            Continue Do
-                        Else
-                            Dim s As String = ""
-                            s += vbLf & vbCr + "Communication problem with the board."
-                            s += vbLf & vbCr + "Please click 'OK' to terminate the application,"
-                            s += vbLf & vbCr + "then reset the board and run the application again."
-                            MessageBox.Show(s, "Attention!!!", MessageBoxButtons.OK)
-                            GlobalConsts.Do_End_Application()
-                        End If
-                    Else
-                        ret = True
-
-                    End If
-                End If
-
-            Catch ex As Exception
-                GlobalConsts.Add_to_LogFile("Func: Exit_from_Fast_mode(); ex.msg: " & ex.Message)
-            End Try
-            ' Without a Continue Do the loop runs only once.
-            Exit Do
-        Loop
-        Return ret
-    End Function
-
     Public Structure STRU_Timing
         Dim OrderNumder, Sensor_IN_Time, Time_Between_Sensors, _
         Sensor_OUT_Time, Time_on_Scale, ErrorCode As Integer

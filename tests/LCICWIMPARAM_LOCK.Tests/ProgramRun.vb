@@ -1,0 +1,243 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports LCIC_WIM_PARAM
+
+''' <summary>
+''' The program (MainForm: LCIC-WIM-PARAM-LOCK's or LCIC-WIM-PARAM's main form, as the test project
+''' imports it) as its start makes it (My.MyApplication.OnCreateMainForm), in a folder of its own
+''' with the board stand-in on COM3. The main form's Activated never returns (it polls the
+''' board until the program ends), so the program runs on a UI thread of its own and the test reads
+''' and drives its forms through Invoke. Message boxes are recorded in Messages ("caption: text")
+''' and answered by Answer (by default No where there is a No, else OK); the port chooser is
+''' confirmed with its Start button, as the user would.
+''' </summary>
+Public Class ProgramRun
+    Implements IDisposable
+
+    Public Const Port As Integer = 3
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "prog-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Board As BoardStandIn
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Errors As New List(Of Exception)
+    Public Answer As Func(Of String, DialogResult)
+    ''' <summary>
+    ''' What the user does in a form of the program when it shows, by its class name.
+    ''' </summary>
+    Public ReadOnly OnShown As New Dictionary(Of String, Action(Of Form))
+    Private ReadOnly m_Shown As New List(Of Form)
+    Public Form As MainForm
+    Private ReadOnly m_Thread As Thread
+
+    ''' <summary>
+    ''' Starts the program; boardData holds data-file lines ("R2006=6382179") added to
+    ''' stubs/board.dat, files holds files (name, text) put in the program's folder first, and
+    ''' boardCommands is sent to the board before the program starts.
+    ''' </summary>
+    Public Sub New(Optional ByVal boardData As String = "", Optional ByVal files As String()() = Nothing, Optional ByVal boardCommands As String = "")
+        Directory.CreateDirectory(Folder)
+        For Each f As String() In If(files, New String()() {})
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Folder, f(0))))
+            File.WriteAllText(Path.Combine(Folder, f(0)), f(1))
+        Next
+        Dim data As String = Path.Combine(Folder, "board.dat")
+        File.WriteAllText(data, File.ReadAllText(Path.Combine(BoardStandIn.Root, "stubs", "board.dat")) & vbLf & boardData & vbLf)
+        Board = New BoardStandIn(Port, Folder, "--data """ & data & """")
+        Environment.CurrentDirectory = Folder
+        If boardCommands <> "" Then
+            Dim com As New COMport_DirectUSB
+            com.Open(Port, 115200, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            com.WriteCOM(boardCommands)
+            com.Close()
+        End If
+        m_Thread = New Thread(AddressOf Run)
+        m_Thread.SetApartmentState(ApartmentState.STA)
+        m_Thread.IsBackground = True
+        m_Thread.Start()
+        For i As Integer = 1 To 100
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated Then Exit For
+            Thread.Sleep(100)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Sets the modules back to what a new process has: each test is a fresh start of the program.
+    ''' </summary>
+    Private Shared Sub Reset_Modules()
+        For Each t As Type In {GetType(GlobalConsts), GetType(ParamLockPW), GetType(NewBaudrate), GetType(GlobalConsts).Assembly.GetType("WinAPI")}
+            If t Is Nothing Then Continue For
+            For Each f As FieldInfo In t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+                If Not f.IsLiteral AndAlso Not f.IsInitOnly Then f.SetValue(Nothing, If(f.FieldType.IsValueType, Activator.CreateInstance(f.FieldType), Nothing))
+            Next
+            t.TypeInitializer.Invoke(Nothing, Nothing)
+        Next
+    End Sub
+
+    Private Sub Run()
+        AddHandler Application.ThreadException, Sub(s, e)
+                                                    SyncLock Errors
+                                                        Errors.Add(e.Exception)
+                                                    End SyncLock
+                                                End Sub
+        Reset_Modules()
+        GlobalConsts.Init_Resolution()
+        GlobalConsts.F_SEL_RS485Address = New IXRELIN.FrmRS485Address
+        GlobalConsts.Master_M_Form = New MainForm
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, AddressOf Handle_Dialogs
+        t.Start()
+        Form = GlobalConsts.Master_M_Form
+        Application.Run(Form)
+    End Sub
+
+    Private Sub Handle_Dialogs(ByVal sender As Object, ByVal e As EventArgs)
+        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                Dim text As String = CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f))
+                Dim buttons As MessageBoxButtons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+                SyncLock Messages
+                    Messages.Add(f.Text & ": " & text)
+                End SyncLock
+                If Answer IsNot Nothing Then
+                    f.DialogResult = Answer(text)
+                ElseIf buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel Then
+                    f.DialogResult = DialogResult.No
+                Else
+                    f.DialogResult = DialogResult.OK
+                End If
+            End If
+        Next
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f.Visible AndAlso OnShown.ContainsKey(f.GetType().Name) AndAlso Not m_Shown.Contains(f) Then
+                m_Shown.Add(f)
+                OnShown(f.GetType().Name)(f)
+            End If
+        Next
+        Dim chooser As FrmSelectPort = GlobalConsts.F_SEL_PRT
+        If chooser.Visible AndAlso chooser.LstPorts.SelectedIndex >= 0 AndAlso chooser.btnStart.Enabled Then chooser.btnStart.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Answers a file dialog (its form, "DialogForm") with the file, or cancels it for Nothing.
+    ''' </summary>
+    Public Shared Sub Answer_File_Dialog(ByVal f As Form, ByVal sFile As String)
+        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim dialog As Object = f.GetType().GetField("owner", flags).GetValue(f)
+        If sFile Is Nothing Then
+            CType(GetType(FileDialog).GetField("cancelButton", flags).GetValue(dialog), Button).PerformClick()
+        Else
+            CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = sFile
+            CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
+        End If
+    End Sub
+
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Form.Invoke(f), T)
+    End Function
+
+    Public Sub Ui(ByVal a As Action)
+        Form.Invoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Waits until the condition holds on the UI thread; fails the test after the timeout.
+    ''' </summary>
+    Public Sub WaitFor(ByVal what As String, ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
+        Dim t As Date = Date.Now.AddSeconds(seconds)
+        Do
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Ui(condition) Then Exit Sub
+            Thread.Sleep(100)
+        Loop While Date.Now < t
+        Throw New TimeoutException("waited for " & what & "; messages: " & String.Join(" | ", Messages) & "; errors: " & String.Join(" | ", Errors.Select(Function(x) x.ToString())))
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the end of the start: the form shown and the weight polled into the LED.
+    ''' </summary>
+    Public Sub WaitStarted()
+        WaitFor("the start", Function() Form.Visible AndAlso Not GlobalConsts.Zast.Visible AndAlso Form.DigitalLED1.Text <> "78995439")
+    End Sub
+
+    Public Function MessageCount() As Integer
+        SyncLock Messages
+            Return Messages.Count
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Types the text into the box as a user would: focus, then the text.
+    ''' </summary>
+    Public Sub Type(ByVal box As TextBox, ByVal text As String)
+        Ui(Sub()
+               box.Focus()
+               box.Text = text
+           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Presses the key in the control, as the form's key handlers see it.
+    ''' </summary>
+    Public Sub Press(ByVal c As Control, ByVal key As Keys)
+        Ui(Sub() c.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)}))
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the control as the user would, through its Click event.
+    ''' </summary>
+    Public Sub Click(ByVal c As Control)
+        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>
+    ''' Ends the program's run and frees the board's port.
+    ''' </summary>
+    Public Sub [Stop]()
+        If Not m_Thread.IsAlive Then Exit Sub
+        Try
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated Then
+                ' The forms are disposed on their own thread, not later by the finalizer.
+                Ui(Sub()
+                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
+                           Try
+                               f.Dispose()
+                           Catch ex As Exception
+                           End Try
+                       Next
+                   End Sub)
+            End If
+        Catch ex As Exception
+        End Try
+        m_Thread.Abort()
+        m_Thread.Join(10000)
+        GlobalConsts.m_CommPort.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The board's register n, asked by the test itself once the program has stopped.
+    ''' </summary>
+    Public Function Register(ByVal n As Integer) As Double
+        [Stop]()
+        Dim com As New COMport_DirectUSB
+        com.Open(Port, 115200, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+        Try
+            ' What the board still sends to the stopped program is dropped first.
+            Thread.Sleep(200)
+            com.ClearInputBuffer()
+            com.WriteCOM("R" & n & vbCr)
+            Thread.Sleep(100)
+            Dim k As Integer = com.ReadCOM(64)
+            Return Double.Parse(com.InputStreamString.Substring(0, k).Split(ControlChars.Cr)(1), Globalization.CultureInfo.InvariantCulture)
+        Finally
+            com.Close()
+        End Try
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        [Stop]()
+        Board.Dispose()
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(Folder, True)
+    End Sub
+
+End Class
