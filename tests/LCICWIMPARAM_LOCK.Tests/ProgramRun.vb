@@ -208,7 +208,8 @@ Public Class ProgramRun
             End If
         Catch ex As Exception
         End Try
-        m_Thread.Abort()
+        ' The disposed main form ends the program's message loop; Mono's Thread.Abort can crash
+        ' the runner, so a thread still busy is left to end with it (a background thread).
         m_Thread.Join(10000)
         GlobalConsts.m_CommPort.Close()
     End Sub
