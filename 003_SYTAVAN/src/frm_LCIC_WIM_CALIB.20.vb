@@ -9,9 +9,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
     ''' </summary>
     Friend Board_Param_Is_Default(11) As Boolean
 
-    ''' <summary>The baud rates Do_New_Baudrate steps through, index 0 first.</summary>
-    Private Shared ReadOnly New_Baudrate_Value As Integer() = {115200, 57600, 38400, 28800, 19200, 14400, 9600, 4800}
-
 #Region " the board link "
     ''' <summary>
     ''' Opens the port, switches the RS-485 bus to iFirstRS485Address and asks the board for its
@@ -105,25 +102,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
             End Try
         Next
         Return 0
-    End Function
-
-    ''' <summary>
-    ''' On a serial (SCI) port, moves iBaudRateCur to the next rate of New_Baudrate_Value and
-    ''' returns True; past the last rate the user is told, and False is returned. USB ports keep
-    ''' their rate (False).
-    ''' </summary>
-    Public Function Do_New_Baudrate(ByVal port As Integer) As Boolean
-        If sShortPortName.IndexOf("USB") >= 0 Then Return False
-        Dim i As Integer = Array.IndexOf(New_Baudrate_Value, iBaudRateCur) + 1
-        If i < 1 Or i >= New_Baudrate_Value.Length Then
-            MessageBox.Show("Board does not respond." & vbLf & vbCr & _
-                " Try to reset the board, or" & vbLf & vbCr & _
-                " disconnect the board from PC's serial port and connect it to the PC's USB port.", "Communication problem", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            iBaudRateCur = New_Baudrate_Value(0)
-            Return False
-        End If
-        iBaudRateCur = New_Baudrate_Value(i)
-        Return True
     End Function
 
     ''' <summary>True when the board keeps what is written to it: R190 reads back the 12345 that

@@ -274,27 +274,6 @@ Partial Public Class FrmTORLATOS
         End Try
     End Function
 
-    Private Shared ReadOnly New_Baudrate_Value As Integer() = {115200, 57600, 38400, 28800, 19200}
-
-    ''' <summary>
-    ''' On a serial (SCI) port, moves iBaudRateCur to the next rate the board may use and returns
-    ''' True; after the last one the user is told, the rate starts over and False is returned. A
-    ''' USB port keeps its rate (False).
-    ''' </summary>
-    Public Function Do_New_Baudrate(ByVal port As Integer) As Boolean
-        If sShortPortName.IndexOf("SCI port COM" & CStr(port)) < 0 Then Return False
-        Dim i As Integer = Array.IndexOf(New_Baudrate_Value, iBaudRateCur) + 1
-        If i < 1 Or i >= New_Baudrate_Value.Length Then
-            MessageBox.Show("Board does not respond." & vbLf & vbCr &
-                " Try to reset the board, or" & vbLf & vbCr &
-                " disconnect the board from PC's serial port and connect it to the PC's USB port.", "Communication problem", MessageBoxButtons.OK, MessageBoxIcon.Information)
-            iBaudRateCur = New_Baudrate_Value(0)
-            Return False
-        End If
-        iBaudRateCur = New_Baudrate_Value(i)
-        Return True
-    End Function
-
     ''' <summary>
     ''' Reads the board's reply to the command just written, up to ResponseLength characters (throws
     ''' "Read Error: Timeout error" when none comes).

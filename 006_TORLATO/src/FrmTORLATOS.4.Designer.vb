@@ -128,7 +128,7 @@ Partial Class FrmTORLATOS
         Me.ListboxGroup.ItemHeight = 19
         Me.ListboxGroup.Location = New System.Drawing.Point(16, 28)
         Me.ListboxGroup.Name = "ListboxGroup"
-        Me.ListboxGroup.Size = New System.Drawing.Size(cSR500_B, 4)
+        Me.ListboxGroup.Size = New System.Drawing.Size(cSR500_B, 80)
         Me.ListboxGroup.TabIndex = 1
         '
         'btnSetGroup
@@ -154,7 +154,7 @@ Partial Class FrmTORLATOS
         Me.ListBoxPorts.ItemHeight = 19
         Me.ListBoxPorts.Location = New System.Drawing.Point(16, 28)
         Me.ListBoxPorts.Name = "ListBoxPorts"
-        Me.ListBoxPorts.Size = New System.Drawing.Size(73, 4)
+        Me.ListBoxPorts.Size = New System.Drawing.Size(73, 80)
         Me.ListBoxPorts.TabIndex = 1
         '
         'GrStabilization

@@ -194,23 +194,23 @@ Public Class ProgramRun
     ''' </summary>
     Public Sub [Stop]()
         If Not m_Thread.IsAlive Then Exit Sub
-        Try
-            If Form IsNot Nothing AndAlso Form.IsHandleCreated Then
-                ' The forms are disposed on their own thread, not later by the finalizer.
-                Ui(Sub()
-                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
-                           Try
-                               f.Dispose()
-                           Catch ex As Exception
-                           End Try
-                       Next
-                   End Sub)
-            End If
-        Catch ex As Exception
-        End Try
-        ' The disposed main form ends the program's message loop; Mono's Thread.Abort can crash
-        ' the runner, so a thread still busy is left to end with it (a background thread).
-        m_Thread.Join(10000)
+        ' The main form's Activated loop never returns (the program ends with End), so the forms
+        ' are disposed on their own thread and the thread is then parked for good: it polls no
+        ' port of a later run (Mono's Thread.Abort can crash the runner).
+        If Form IsNot Nothing AndAlso Form.IsHandleCreated Then
+            Dim parked As New ManualResetEvent(False)
+            Form.BeginInvoke(New Action(Sub()
+                                            For Each f As Form In Application.OpenForms.Cast(Of Form)().Reverse().ToArray()
+                                                Try
+                                                    f.Dispose()
+                                                Catch ex As Exception
+                                                End Try
+                                            Next
+                                            parked.Set()
+                                            Thread.Sleep(Timeout.Infinite)
+                                        End Sub))
+            parked.WaitOne(60000)
+        End If
         GlobalConsts.m_CommPort.Close()
     End Sub
 

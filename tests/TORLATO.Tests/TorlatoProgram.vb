@@ -1,0 +1,273 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports TORLATO
+
+''' <summary>
+''' LCIC-WIM-SETTINGS as its start makes it (My.MyApplication.OnCreateMainForm), run on a UI thread
+''' of its own in a folder of its own (its program folder is &lt;folder&gt;\bin, so the "..\" files it
+''' reads are in &lt;folder&gt;), with the board stand-in on COM3. The test drives the forms through
+''' Invoke. Message boxes are recorded in Messages ("caption: text") and answered by Answer (by
+''' default No where there is a No, else OK); the port chooser is confirmed with Start and the
+''' password form answered with Password, as the user would.
+''' </summary>
+Public Class TorlatoProgram
+    Implements IDisposable
+
+    Public Const Port As Integer = 3
+    Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "torlato-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Folder As String = Path.Combine(Root, "bin")
+    Public ReadOnly Board As BoardStandIn
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Errors As New List(Of Exception)
+    Public Answer As Func(Of String, DialogResult)
+    ''' <summary>What the user types in the password form (Nothing: Cancel).</summary>
+    Public Password As String
+    Public Form As FrmTORLATOS
+    Private m_Dialogs As System.Windows.Forms.Timer
+    ' One UI thread for every run in the test process (WinForms on Mono keeps one window list), with
+    ' a hidden form to reach it; the program whose messages and errors are recorded.
+    Private Shared s_Host As Form
+    Private Shared s_Current As TorlatoProgram
+    Private ReadOnly m_Answered As New List(Of Form)
+
+    ''' <summary>
+    ''' Starts the program; boardData holds data-file lines ("R2006=6382179") that replace or add to
+    ''' those of stubs/board.dat. The marker of the user's earlier choice of the serial port
+    ''' (..\UseSerialPortOnly.txt) is put in place first, and files (name, text) in the program's
+    ''' folder.
+    ''' </summary>
+    Public Sub New(Optional ByVal boardData As String = "", Optional ByVal files As String()() = Nothing)
+        Directory.CreateDirectory(Folder)
+        File.WriteAllText(Path.Combine(Root, "UseSerialPortOnly.txt"), "UseSerialPortOnly" & vbCrLf)
+        For Each f As String() In If(files, New String()() {})
+            Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Folder, f(0))))
+            File.WriteAllText(Path.Combine(Folder, f(0)), f(1))
+        Next
+        Dim data As String = Path.Combine(Root, "board.dat")
+        File.WriteAllText(data, File.ReadAllText(Path.Combine(BoardStandIn.Root, "stubs", "board.dat")) & vbLf & boardData & vbLf)
+        Board = New BoardStandIn(Port, Folder, "--data """ & data & """")
+        Environment.CurrentDirectory = Folder
+        s_Current = Me
+        Ensure_Ui_Thread()
+        s_Host.Invoke(New Action(AddressOf Run))
+    End Sub
+
+    Private Shared Sub Ensure_Ui_Thread()
+        If s_Host IsNot Nothing Then Exit Sub
+        Dim ready As New ManualResetEvent(False)
+        Dim t As New Thread(Sub()
+                                AddHandler Application.ThreadException, Sub(s, e)
+                                                                            SyncLock s_Current.Errors
+                                                                                s_Current.Errors.Add(e.Exception)
+                                                                            End SyncLock
+                                                                        End Sub
+                                s_Host = New Form With {.ShowInTaskbar = False}
+                                Dim h As IntPtr = s_Host.Handle
+                                ready.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+    End Sub
+
+    Private Sub Run()
+        ' What an earlier run in this test process left in the program's modules.
+        GlobalConsts.ApplicationFolder = Folder
+        GlobalConsts.Appldir = Folder
+        GlobalConsts.Caption_defined_Flag = False
+        GlobalConsts.iBaudRateCur = 115200
+        ParamLockPW.iStartTimeCurrentPassword = 0
+        ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW = True
+        ParamLockPW.iPARAM_LOCK_Status = 0
+        ParamLockPW.FLag_TMP_Save_Board2 = False
+        ParamLockPW.Flag_Read_Board_With_Disabled = True
+        ParamLockPW.Flag_Msg_NO = False
+        GlobalConsts.F_SEL_RS485Address = Nothing
+        GlobalConsts.SetpointForm = Nothing
+        GlobalConsts.FrmA_O = Nothing
+        GlobalConsts.frm_SimDotsTable = Nothing
+        GlobalConsts.frm_CorrFactorTable2 = Nothing
+        GlobalConsts.bo_Analog_Output_Frm_is_Open = False
+        GlobalConsts.SetPointForm_Flag = False
+        GlobalConsts.m_CommPort = New COMport_DirectUSB
+        Dim app As New Global.TORLATO.My.MyApplication
+        app.GetType().GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, Nothing)
+        m_Dialogs = New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler m_Dialogs.Tick, AddressOf Handle_Dialogs
+        m_Dialogs.Start()
+        Form = GlobalConsts.Master_M_Form
+        Form.Show()
+    End Sub
+
+    Private Sub Handle_Dialogs(ByVal sender As Object, ByVal e As EventArgs)
+        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                Dim text As String = CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f))
+                Dim buttons As MessageBoxButtons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
+                SyncLock Messages
+                    Messages.Add(f.Text & ": " & text)
+                End SyncLock
+                If Answer IsNot Nothing Then
+                    f.DialogResult = Answer(text)
+                ElseIf buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel Then
+                    f.DialogResult = DialogResult.No
+                Else
+                    f.DialogResult = DialogResult.OK
+                End If
+            ElseIf TypeOf f Is FrmPassword AndAlso f.Visible AndAlso Not m_Answered.Contains(f) Then
+                m_Answered.Add(f)
+                Dim pw As FrmPassword = CType(f, FrmPassword)
+                SyncLock Messages
+                    Messages.Add("Password: " & pw.LbLPW_msg.Text)
+                End SyncLock
+                If Password Is Nothing Then
+                    pw.Close()
+                Else
+                    pw.txtPassword.Text = Password
+                    pw.btnOK_Password.PerformClick()
+                    If pw.LbLPW_msg.Text <> "Password is correct" Then pw.Close()
+                End If
+            End If
+        Next
+        Dim chooser As FrmSelectPort = GlobalConsts.F_SEL_PRT
+        If chooser IsNot Nothing AndAlso chooser.Visible AndAlso chooser.LstPorts.SelectedIndex >= 0 AndAlso chooser.btnStart.Enabled Then chooser.btnStart.PerformClick()
+    End Sub
+
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(s_Host.Invoke(f), T)
+    End Function
+
+    Public Sub Ui(ByVal a As Action)
+        s_Host.Invoke(a)
+    End Sub
+
+    ''' <summary>
+    ''' Waits until the condition holds on the UI thread; fails the test after the timeout.
+    ''' </summary>
+    Public Sub WaitFor(ByVal what As String, ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
+        Dim t As Date = Date.Now.AddSeconds(seconds)
+        Do
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Ui(condition) Then Exit Sub
+            Thread.Sleep(100)
+        Loop While Date.Now < t
+        Throw New TimeoutException("waited for " & what & "; messages: " & String.Join(" | ", Messages) & "; errors: " & String.Join(" | ", Errors.Select(Function(x) x.ToString())))
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the end of the start: the form shown and the main loop running.
+    ''' </summary>
+    Public Sub WaitStarted()
+        WaitFor("the start", Function() Form.Visible AndAlso Form.TimerMainLoop.Enabled AndAlso Not GlobalConsts.zast.Visible, 120)
+    End Sub
+
+    ''' <summary>
+    ''' The board's register n (see Ask).
+    ''' </summary>
+    Public Function Register(ByVal n As Integer) As Double
+        Return Double.Parse(Ask("R" & n & vbCr).Split(ControlChars.Cr)(1), Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' The board's reply to the command, asked by the test itself on the UI thread between two of
+    ''' the program's exchanges (the program opens its port again for each), once the main loop is
+    ''' idle (its timer is off while it works).
+    ''' </summary>
+    Public Function Ask(ByVal command As String) As String
+        Dim t As Date = Date.Now.AddSeconds(120)
+        Do
+            Dim reply As String = Ui(Function() Ask_Idle(command))
+            If reply IsNot Nothing Then Return reply
+            Thread.Sleep(100)
+        Loop While Date.Now < t
+        Throw New TimeoutException("the program stayed busy; " & command & "; messages: " & String.Join(" | ", Messages) & "; errors: " & String.Join(" | ", Errors.Select(Function(x) x.ToString())))
+    End Function
+
+    Private Function Ask_Idle(ByVal command As String) As String
+        If Not Form.TimerMainLoop.Enabled Then Return Nothing
+        GlobalConsts.m_CommPort.Close()
+        Dim com As New COMport_DirectUSB
+        com.Open(Port, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+        Try
+            com.ClearInputBuffer()
+            com.WriteCOM(command)
+            Dim k As Integer = com.ReadCOM(64)
+            Return com.InputStreamString.Substring(0, k)
+        Finally
+            com.Close()
+        End Try
+    End Function
+
+    Public Function MessageCount() As Integer
+        SyncLock Messages
+            Return Messages.Count
+        End SyncLock
+    End Function
+
+    Public Function LastMessage() As String
+        SyncLock Messages
+            Return If(Messages.Count = 0, "", Messages(Messages.Count - 1))
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Types the text into the box as a user would: focus, then the text.
+    ''' </summary>
+    Public Sub Type(ByVal box As Control, ByVal text As String)
+        Ui(Sub()
+               box.Focus()
+               box.Text = text
+           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Presses the key (with its modifiers) in the control, as the form's key handlers see it.
+    ''' </summary>
+    Public Sub Press(ByVal c As Control, ByVal key As Keys)
+        Ui(Sub()
+               c.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)})
+               c.GetType().GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)})
+           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the control (or menu item) as the user would, through its Click event.
+    ''' </summary>
+    Public Sub Click(ByVal c As Object)
+        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>
+    ''' Ends the program's run and frees the board's port.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' The forms go once the main loop is idle, so that no other run's windows stay behind.
+        Try
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated Then
+                Dim t As Date = Date.Now.AddSeconds(60)
+                Do Until Ui(Function() Form.TimerMainLoop.Enabled) OrElse Date.Now > t
+                    Thread.Sleep(100)
+                Loop
+                Ui(Sub()
+                       m_Dialogs.Stop()
+                       Form.TimerMainLoop.Enabled = False
+                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                           If f IsNot s_Host Then f.Dispose()
+                       Next
+                   End Sub)
+            End If
+        Catch ex As Exception
+        End Try
+        GlobalConsts.m_CommPort.Close()
+        Board.Dispose()
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Try
+            If Environment.GetEnvironmentVariable("TORLATO_TESTS_KEEP") Is Nothing Then Directory.Delete(Root, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+End Class
