@@ -244,9 +244,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
             A2D_WGT_Flag = True
 
             GlobalConsts.m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
-            ' What an earlier exchange left unread (a write's reply is longer than ResponseLength)
-            ' is not this command's reply.
-            GlobalConsts.m_CommPort.ClearInputBuffer()
             iStartTime = 0
 
             Dim i As Integer = 0

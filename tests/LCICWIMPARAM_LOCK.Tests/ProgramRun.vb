@@ -7,20 +7,16 @@ Imports LCIC_WIM_PARAM
 ''' The program (MainForm: LCIC-WIM-PARAM-LOCK's or LCIC-WIM-PARAM's main form, as the test project
 ''' imports it) as its start makes it (My.MyApplication.OnCreateMainForm), in a folder of its own
 ''' with the board stand-in on COM3. The main form's Activated never returns (it polls the
-''' board until the program ends), so the program runs on a UI thread of its own and the test reads
-''' and drives its forms through Invoke. Message boxes are recorded in Messages ("caption: text")
-''' and answered by Answer (by default No where there is a No, else OK); the port chooser is
-''' confirmed with its Start button, as the user would.
+''' board until the program ends), so the program runs on a UI thread of its own (see
+''' ProgramHarness); the port chooser is confirmed with its Start button, as the user would.
 ''' </summary>
 Public Class ProgramRun
+    Inherits ProgramHarness
     Implements IDisposable
 
     Public Const Port As Integer = 3
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "prog-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Board As BoardStandIn
-    Public ReadOnly Messages As New List(Of String)
-    Public ReadOnly Errors As New List(Of Exception)
-    Public Answer As Func(Of String, DialogResult)
     ''' <summary>
     ''' What the user does in a form of the program when it shows, by its class name.
     ''' </summary>
@@ -90,23 +86,21 @@ Public Class ProgramRun
         Application.Run(Form)
     End Sub
 
+    Protected Overrides ReadOnly Property UiControl As Control
+        Get
+            Return Form
+        End Get
+    End Property
+
+    Protected Overrides ReadOnly Property MainWindow As Form
+        Get
+            Return Form
+        End Get
+    End Property
+
     Private Sub Handle_Dialogs(ByVal sender As Object, ByVal e As EventArgs)
-        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                Dim text As String = CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f))
-                Dim buttons As MessageBoxButtons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
-                SyncLock Messages
-                    Messages.Add(f.Text & ": " & text)
-                End SyncLock
-                If Answer IsNot Nothing Then
-                    f.DialogResult = Answer(text)
-                ElseIf buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel Then
-                    f.DialogResult = DialogResult.No
-                Else
-                    f.DialogResult = DialogResult.OK
-                End If
-            End If
+            Answer_Message_Box(f)
         Next
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If f.Visible AndAlso OnShown.ContainsKey(f.GetType().Name) AndAlso Not m_Shown.Contains(f) Then
@@ -132,26 +126,6 @@ Public Class ProgramRun
         End If
     End Sub
 
-    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Form.Invoke(f), T)
-    End Function
-
-    Public Sub Ui(ByVal a As Action)
-        Form.Invoke(a)
-    End Sub
-
-    ''' <summary>
-    ''' Waits until the condition holds on the UI thread; fails the test after the timeout.
-    ''' </summary>
-    Public Sub WaitFor(ByVal what As String, ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
-        Dim t As Date = Date.Now.AddSeconds(seconds)
-        Do
-            If Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Ui(condition) Then Exit Sub
-            Thread.Sleep(100)
-        Loop While Date.Now < t
-        Throw New TimeoutException("waited for " & what & "; messages: " & String.Join(" | ", Messages) & "; errors: " & String.Join(" | ", Errors.Select(Function(x) x.ToString())))
-    End Sub
-
     ''' <summary>
     ''' Waits for the end of the start: the form shown and the weight polled into the LED.
     ''' </summary>
@@ -159,34 +133,11 @@ Public Class ProgramRun
         WaitFor("the start", Function() Form.Visible AndAlso Not GlobalConsts.Zast.Visible AndAlso Form.DigitalLED1.Text <> "78995439")
     End Sub
 
-    Public Function MessageCount() As Integer
-        SyncLock Messages
-            Return Messages.Count
-        End SyncLock
-    End Function
-
-    ''' <summary>
-    ''' Types the text into the box as a user would: focus, then the text.
-    ''' </summary>
-    Public Sub Type(ByVal box As TextBox, ByVal text As String)
-        Ui(Sub()
-               box.Focus()
-               box.Text = text
-           End Sub)
-    End Sub
-
     ''' <summary>
     ''' Presses the key in the control, as the form's key handlers see it.
     ''' </summary>
     Public Sub Press(ByVal c As Control, ByVal key As Keys)
         Ui(Sub() c.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)}))
-    End Sub
-
-    ''' <summary>
-    ''' Clicks the control as the user would, through its Click event.
-    ''' </summary>
-    Public Sub Click(ByVal c As Control)
-        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty}))
     End Sub
 
     ''' <summary>

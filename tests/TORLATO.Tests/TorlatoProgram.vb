@@ -5,22 +5,19 @@ Imports TORLATO
 
 ''' <summary>
 ''' LCIC-WIM-SETTINGS as its start makes it (My.MyApplication.OnCreateMainForm), run on a UI thread
-''' of its own in a folder of its own (its program folder is &lt;folder&gt;\bin, so the "..\" files it
-''' reads are in &lt;folder&gt;), with the board stand-in on COM3. The test drives the forms through
-''' Invoke. Message boxes are recorded in Messages ("caption: text") and answered by Answer (by
-''' default No where there is a No, else OK); the port chooser is confirmed with Start and the
-''' password form answered with Password, as the user would.
+''' of its own (see ProgramHarness) in a folder of its own (its program folder is &lt;folder&gt;\bin,
+''' so the "..\" files it reads are in &lt;folder&gt;), with the board stand-in on COM3. The port
+''' chooser is confirmed with Start and the password form answered with Password, as the user
+''' would.
 ''' </summary>
 Public Class TorlatoProgram
+    Inherits ProgramHarness
     Implements IDisposable
 
     Public Const Port As Integer = 3
     Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "torlato-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Folder As String = Path.Combine(Root, "bin")
     Public ReadOnly Board As BoardStandIn
-    Public ReadOnly Messages As New List(Of String)
-    Public ReadOnly Errors As New List(Of Exception)
-    Public Answer As Func(Of String, DialogResult)
     ''' <summary>What the user types in the password form (Nothing: Cancel).</summary>
     Public Password As String
     Public Form As FrmTORLATOS
@@ -102,22 +99,21 @@ Public Class TorlatoProgram
         Form.Show()
     End Sub
 
+    Protected Overrides ReadOnly Property UiControl As Control
+        Get
+            Return s_Host
+        End Get
+    End Property
+
+    Protected Overrides ReadOnly Property MainWindow As Form
+        Get
+            Return Form
+        End Get
+    End Property
+
     Private Sub Handle_Dialogs(ByVal sender As Object, ByVal e As EventArgs)
-        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                Dim text As String = CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f))
-                Dim buttons As MessageBoxButtons = CType(f.GetType().GetField("msgbox_buttons", flags).GetValue(f), MessageBoxButtons)
-                SyncLock Messages
-                    Messages.Add(f.Text & ": " & text)
-                End SyncLock
-                If Answer IsNot Nothing Then
-                    f.DialogResult = Answer(text)
-                ElseIf buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel Then
-                    f.DialogResult = DialogResult.No
-                Else
-                    f.DialogResult = DialogResult.OK
-                End If
+            If Answer_Message_Box(f) Then
             ElseIf TypeOf f Is FrmPassword AndAlso f.Visible AndAlso Not m_Answered.Contains(f) Then
                 m_Answered.Add(f)
                 Dim pw As FrmPassword = CType(f, FrmPassword)
@@ -135,26 +131,6 @@ Public Class TorlatoProgram
         Next
         Dim chooser As FrmSelectPort = GlobalConsts.F_SEL_PRT
         If chooser IsNot Nothing AndAlso chooser.Visible AndAlso chooser.LstPorts.SelectedIndex >= 0 AndAlso chooser.btnStart.Enabled Then chooser.btnStart.PerformClick()
-    End Sub
-
-    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(s_Host.Invoke(f), T)
-    End Function
-
-    Public Sub Ui(ByVal a As Action)
-        s_Host.Invoke(a)
-    End Sub
-
-    ''' <summary>
-    ''' Waits until the condition holds on the UI thread; fails the test after the timeout.
-    ''' </summary>
-    Public Sub WaitFor(ByVal what As String, ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60)
-        Dim t As Date = Date.Now.AddSeconds(seconds)
-        Do
-            If Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Ui(condition) Then Exit Sub
-            Thread.Sleep(100)
-        Loop While Date.Now < t
-        Throw New TimeoutException("waited for " & what & "; messages: " & String.Join(" | ", Messages) & "; errors: " & String.Join(" | ", Errors.Select(Function(x) x.ToString())))
     End Sub
 
     ''' <summary>
@@ -201,27 +177,11 @@ Public Class TorlatoProgram
         End Try
     End Function
 
-    Public Function MessageCount() As Integer
-        SyncLock Messages
-            Return Messages.Count
-        End SyncLock
-    End Function
-
     Public Function LastMessage() As String
         SyncLock Messages
             Return If(Messages.Count = 0, "", Messages(Messages.Count - 1))
         End SyncLock
     End Function
-
-    ''' <summary>
-    ''' Types the text into the box as a user would: focus, then the text.
-    ''' </summary>
-    Public Sub Type(ByVal box As Control, ByVal text As String)
-        Ui(Sub()
-               box.Focus()
-               box.Text = text
-           End Sub)
-    End Sub
 
     ''' <summary>
     ''' Presses the key (with its modifiers) in the control, as the form's key handlers see it.
@@ -231,13 +191,6 @@ Public Class TorlatoProgram
                c.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)})
                c.GetType().GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(key)})
            End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Clicks the control (or menu item) as the user would, through its Click event.
-    ''' </summary>
-    Public Sub Click(ByVal c As Object)
-        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty}))
     End Sub
 
     ''' <summary>
