@@ -757,13 +757,11 @@ Partial Public Class FrmTORLATOS
 
     Private Sub MenuBR19200_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR19200.Click
         Check_menu_Baudrate(sender)
-        New_Baudrate = sender
 
     End Sub
 
     Private Sub MenuBR38400_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR38400.Click
         Check_menu_Baudrate(sender)
-        New_Baudrate = sender
 
     End Sub
 
@@ -774,17 +772,14 @@ Partial Public Class FrmTORLATOS
 
     Private Sub MenuBR115200_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR115200.Click
         Check_menu_Baudrate(sender)
-        New_Baudrate = sender
 
     End Sub
 
     Private Sub MenuBR230400_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Check_menu_Baudrate(sender)
-        New_Baudrate = sender
     End Sub
     Private Sub MenuBR28800_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuBR28800.Click
         Check_menu_Baudrate(sender)
-        New_Baudrate = sender
     End Sub
     Private Sub SaveNewBaudrate2Board(ByVal NewBaudRate As Integer)
         Dim iCurrentBaudrate As Integer

@@ -110,7 +110,11 @@ Partial Public Class FrmTORLATOS
         CommandString = CommandString.Substring(1)
         Thread.Sleep(cSR4000_B)
         m_CommPort.WriteCOM(CommandString)
+        ' The main loop's timer waits, so that the loop does not use the port inside the exchange.
+        Dim bMainLoop As Boolean = TimerMainLoop.Enabled
+        TimerMainLoop.Enabled = False
         Application.DoEvents()
+        TimerMainLoop.Enabled = bMainLoop
         Thread.Sleep(20)
     End Sub
 

@@ -395,7 +395,7 @@ Partial Public Class FrmTORLATOS
         FLag_TMP_Save_Board2 = False
         Exit Sub
       End If
-      If iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.OpenForParameters Or iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.Open Then
+      If iPARAM_LOCK_Status = iPARAM_LOCK_Status_Enum.OpenForParameters Then
         Dim sError As String
         Dim iDel As Integer
         Dim Flag_Check_loop As Boolean = True

@@ -101,7 +101,7 @@ Partial Public Class FrmTORLATOS
         End If
         If FlagUpdate_simData Then
             FlagUpdate_simData = False
-            iSDT_SIZE = NumberOfpoints_simData
+            frm_SimDotsTable.Update_simData(NumberOfpoints_simData)
         End If
         If Read_Simulator_Param_Flag AndAlso SimulatorForm IsNot Nothing Then
             Read_Simulator_Param_Flag = False
@@ -188,6 +188,8 @@ Partial Public Class FrmTORLATOS
                 SaveToBoard_Parameters(0)
             End If
             Are_data_changed()
+            Dim sLibraryFile As String = Is_Lib_File_Free()
+            If sLibraryFile.EndsWith(".Lbr") Then Save_Library_File(sLibraryFile)
         Finally
             TimerMainLoop.Enabled = True
         End Try
@@ -440,6 +442,29 @@ Partial Public Class FrmTORLATOS
             toolTip1.SetToolTip(ChkSave2Library, "Check to keep the parameters in the library (" & sLibName & ")")
         End If
         toolTip1.SetToolTip(btnLibrary, Full_Library_Dir_name)
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the filling parameters in the library file sFile, a "key,value" line each, in the order
+    ''' Lib_Settings reads them back; the keys it reads only to keep that order have no value.
+    ''' </summary>
+    Private Sub Save_Library_File(ByVal sFile As String)
+        Dim sLines As String() = {"Fill_Name," & txtLibName.Text, "FillingBy," & If(_OptFillingBy_1.Checked, "1", "2"),
+            "SetPoint_index," & cbxSetPointIndex.Text, "SetPoint1," & txtSetpoint1.Text, "SetPoint2," & txtSetpoint2.Text,
+            "SetPoint3," & txtSetpoint3.Text, "SlowValue(%)," & txtSlowSpeedAmount.Text, "Filling_Timeout_ms," & txtFill_Timeout.Text,
+            "AutoCorrection," & ChkAutoCorrection.Checked, "Averaging," & txtBufferSize.Text, "A_T_Activate," & ChkAutoTare.Checked,
+            "A_T_Lo," & txtTareLoLimit.Text, "A_T_Hi," & txtTareHiLimit.Text, "StartFromNumber," & txtStartFromNumber.Text,
+            "txtHiLimit(%)," & txtHiLimit.Text, "DeltaWeight(%)," & txtWeightInterval.Text, "DeltaTime_ms," & txtDeltaTime_ms.Text,
+            "StabilizationTimeout_ms," & txtStabilizationTimeout.Text, "LazyFilling," & ChkLazyFillingActive.Checked,
+            "iOption," & If(_Option1_1.Checked, "1", "2"), "IMS,", "Common_param,", "Filter1,", "Filter2,", "Decimator,",
+            "RS485_address,", "Get_results_immediately,", "Card_Starts_by_reset,", "A_Zero_Activate,", "A_Zero_Lo,", "A_Zero_Hi,",
+            "A_Zero_Time_Limit_sec,", "Analog_Output,", "Activate_AO,", "Voltage_Max,", "Wgt_Max,", "Wgt_Min,", "Update_Freq,",
+            "Digital_Output,", "Output1_mode,", "Output2_mode,", "Output3_mode,", "Output4_mode,", "Setpoint1,", "Setpoint2,",
+            "Setpoint3,", "Setpoint4,", "IMS,", "Splitted 1st Batch," & chkSplitted_1st_Batch.Checked, "IMS,", "Advanced Parameters,",
+            "Delay before_picking_up_the_Result," & frm_Output4.txtDelay_before_picking_up_the_Result.Text,
+            "Outp4FlashesIfScaleIsEmpty_X_ms," & frm_Output4.txtOutp4FlashesIfScaleIsEmpty_X_ms.Text,
+            "Output4onAfterEndFiLL," & frm_Output4.txtOutput4onAfterEndFiLL.Text, "IMS,"}
+        IO.File.WriteAllText(sFile, String.Join(vbCrLf, sLines) & vbCrLf)
     End Sub
 
     ''' <summary>

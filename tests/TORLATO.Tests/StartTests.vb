@@ -87,6 +87,8 @@ Public Class StartTests
             Assert.Equal("64", p.Ui(Function() p.Form.txtFilter1.Text))
             Assert.Equal("60.0", p.Ui(Function() p.Form.txtMaxSpeed.Text))
             Assert.False(p.Ui(Function() p.Form.btnSaveToBoard.Enabled))
+            ' A free board is not asked for the right to write ("{"), which a password opens.
+            Assert.True(ParamLockPW.FLag_TMP_Save_Board2)
         End Using
     End Sub
 
@@ -124,10 +126,12 @@ Public Class StartTests
         Using p As New TorlatoProgram(WimBoard())
             p.Answer = Function(text) DialogResult.Yes
             p.WaitStarted()
+            Dim sw As Stopwatch = Stopwatch.StartNew()
             p.Click(p.Form.MenuBR57600)
             p.WaitFor("the new baud rate", Function() iBaudRateCur = 57600 AndAlso Not p.Form.ProgressBar1.Visible)
             Assert.Equal(57600.0, p.Register(115))
-            Assert.Equal(1.0, p.Register(9))
+            ' The board's clock ("x": ms since its reset) restarted after the click.
+            Assert.InRange(CLng(p.Ask("x").Split("="c, ControlChars.Cr)(1)), 0, sw.ElapsedMilliseconds)
             Assert.Equal(1, p.MessageCount())
         End Using
     End Sub
@@ -137,10 +141,11 @@ Public Class StartTests
         Using p As New TorlatoProgram(WimBoard())
             p.Answer = Function(text) DialogResult.Yes
             p.WaitStarted()
+            Dim sw As Stopwatch = Stopwatch.StartNew()
             p.Click(p.Form.MenuSR5000)
             p.WaitFor("the new rate", Function() p.Form.MenuSR5000.Checked AndAlso Not p.Form.MenuSR5000.Enabled)
             Assert.Equal(10.0, p.Register(20))
-            Assert.Equal(1.0, p.Register(9))
+            Assert.InRange(CLng(p.Ask("x").Split("="c, ControlChars.Cr)(1)), 0, sw.ElapsedMilliseconds)
         End Using
     End Sub
 

@@ -89,19 +89,27 @@ Public Class SubFormTests
 
     <Fact>
     Public Sub CorrectionFactorTable_ReadsEditsAndSavesToItsFileAndTheBoard()
-        ' Ten rows, the speeds 20, 40 ... 200 and the factors 1.00, 1.02 ... 1.18.
-        Dim table As String = String.Join(vbLf, Enumerable.Range(1, 10).Select(Function(k) "R" & (333 + 2 * k) & "=" & (20 * k) & vbLf & "R" & (334 + 2 * k) & "=" & (0.98 + 0.02 * k).ToString(Globalization.CultureInfo.InvariantCulture)))
-        Using p As New TorlatoProgram(StartTests.WimBoard(334) & vbLf & "R334=10" & vbLf & table)
+        ' A table of one row, speed 20 and factor 1.02; the board lacks rows 2 and 3 and holds the
+        ' speeds 80, 100 ... 200 in rows 4 to 10.
+        Dim table As String = String.Join(vbLf, Enumerable.Range(4, 7).Select(Function(k) "R" & (333 + 2 * k) & "=" & (20 * k) & vbLf & "R" & (334 + 2 * k) & "=1"))
+        Using p As New TorlatoProgram(StartTests.WimBoard(334) & vbLf & "R334=1" & vbLf & "R335=20" & vbLf & "R336=1.02" & vbLf & table)
             p.WaitStarted()
             p.Click(p.Form.btnWeightCorrFactor)
             p.WaitFor("the table", Function() frm_CorrFactorTable2 IsNot Nothing AndAlso frm_CorrFactorTable2.Visible)
             Dim t As frmCorrFactorTable = frm_CorrFactorTable2
-            Assert.Equal("40", p.Ui(Function() t.txt_ArrSpeed(2).Text))
-            Assert.Equal("1.0200", p.Ui(Function() t.txt_ArrCorrFactor(2).Text))
+            Assert.Equal("1.0200", p.Ui(Function() t.txt_ArrCorrFactor(1).Text))
+            ' Growing the table writes the defaults of the rows the board lacks while the main loop
+            ' runs; the loop must not cut into those writes.
+            p.Type(t.txtTableSize, "3")
+            Assert.Equal("20", p.Ui(Function() t.txt_ArrSpeed(3).Text))
+            Assert.Equal(20.0, p.Register(339))
+            p.Type(t.txt_ArrSpeed(2), "40")
+            p.Type(t.txt_ArrSpeed(3), "60")
             p.Type(t.txt_ArrCorrFactor(2), "1.05")
             p.Click(t.btnSave)
             p.WaitFor("the save", Function() Not p.Form.Flag_Save_Correction_Factor_table AndAlso p.Form.TimerMainLoop.Enabled, 120)
             Assert.Equal(1.05, p.Register(338), 4)
+            Assert.Equal(60.0, p.Register(339))
             Assert.Contains("40  1.05", File.ReadAllText(Path.Combine(p.Folder, "CorrectionFactorTable.txt")))
         End Using
     End Sub
@@ -123,9 +131,17 @@ Public Class SubFormTests
             p.Click(t.btnUndo)
             Assert.Equal("50.0", p.Ui(Function() t.txt_ArrSD_Wgt(2).Text))
             p.Type(t.txt_ArrSD_Wgt(2), "60")
+            ' A new row is read from the board (which writes its default where it has none), so a
+            ' weight of 0 typed in it is saved too.
+            p.Type(t.txtTableSize, "3")
+            p.WaitFor("row 3", Function() t.Enabled AndAlso t.txt_ArrSD_TimeMS(3).Text = "100")
+            p.Type(t.txt_ArrSD_TimeMS(3), "250")
+            p.Type(t.txt_ArrSD_Wgt(3), "0")
             p.Click(t.btnSaveToBoard)
             p.WaitFor("the save", Function() Not p.Form.Flag_Save_SimDots_table AndAlso p.Form.TimerMainLoop.Enabled, 120)
             Assert.Equal(60.0, p.Register(841))
+            Assert.Equal(250.0, p.Register(822))
+            Assert.Equal(0.0, p.Register(842))
             Assert.True(File.Exists(Path.Combine(p.Folder, DefaultFolderSimDotsData, "Vanto.txt")))
             For Each name As String In {"Hisgraph.exe", "Hisgraph.exe "}
                 File.Copy(Path.Combine(BoardStandIn.Root, "006_TORLATO", "src", "bin", "Debug", name), Path.Combine(p.Folder, name))
