@@ -16,7 +16,7 @@ registers in memory, loaded from a data file, and answers the board's commands:
   {            { CR, the right to write
   x            leaves a running mode: ms=<milliseconds since the last reset> CR
   t            leaves a running mode (no reply)
-  S            reset: the millisecond clock restarts and the reset counter R9 counts one up
+  S            reset: the millisecond clock restarts
   ?            the weight and CR in "%e" form: round((A2D - R6 zero A2D) * R7 gain) steps of the
                resolution that the index R5 selects (0.0001, 0.0002, 0.0005, 0.001 ... 50)
   <            the A2D count and CR
@@ -180,7 +180,6 @@ class Board:
                 self.stop()
             elif c == "S":
                 self.started = time.time()
-                self.registers[9] = self.register(9, 0.0) + 1
                 self.reset()
             elif c == "?":
                 reply += ("%e\r" % self.weight()).encode()

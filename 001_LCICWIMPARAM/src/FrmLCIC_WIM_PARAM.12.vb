@@ -213,6 +213,8 @@ Partial Public Class FrmLCIC_WIM_PARAM
         Catch ex As Exception
             Add_to_ErrorLogFileName("Func:Validation_Test_for_Write_AllParam() ex.msg " & ex.Message)
         End Try
+        BtnBrowse.Enabled = True
+        LstBxParamFiles.Enabled = True
         ParametersFileIsBad(sFile)
         Return False
     End Function
@@ -251,6 +253,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
         For Each m As MenuItem In ContextMenuSelectAddress.MenuItems
             m.Checked = (m Is sender)
         Next
+        Init_ReadAfterSave_Flag(1)
         Read_Param_from_Board()
         Update_RS485Address(iAddress)
     End Sub

@@ -450,6 +450,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
         'LstBxParamFiles
         '
         Me.LstBxParamFiles.BackColor = System.Drawing.Color.White
+        Me.LstBxParamFiles.ForeColor = System.Drawing.SystemColors.WindowText
         Me.LstBxParamFiles.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.LstBxParamFiles.HorizontalScrollbar = True
         Me.LstBxParamFiles.Location = New System.Drawing.Point(12, 22)

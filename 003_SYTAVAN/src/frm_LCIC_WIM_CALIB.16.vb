@@ -249,7 +249,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             End If
 
             If (fLoadCellmV_V_REAL_Old <> CType(txtLoadCellmV_V_REAL.Text, Single)) Then
-                Write_LCIC_WIM_6("W21" & vbCr & txtLoadCellmV_V_REAL.Text & vbCr, "21", Me.LbLZeroZeroA2D, "0.00", sTemp, Me.ProgressBar1)
+                Write_LCIC_WIM_6("W31" & vbCr & txtLoadCellmV_V_REAL.Text & vbCr, "31", Me.LbLZeroZeroA2D, "0.00", sTemp, Me.ProgressBar1)
             End If
 
             If (fZeroBalance_REAL_Old <> CType(txtZeroBalance_REAL.Text, Single)) Then

@@ -1,7 +1,7 @@
-// Stands in for Hisgraph.exe, the history-graph viewer that 004_ELLETRO starts with Shell as
-// "<folder>\Hisgraph.exe $<file>". It is not here; this one records what it was given: one line
-// per start in Hisgraph.log beside it, with the argument, the file named after "$", whether that
-// file exists and how many lines it holds.
+// Stands in for Hisgraph.exe, the history-graph viewer that 004_ELLETRO and 006_TORLATO start with
+// Shell as "<folder>\Hisgraph.exe $<file>". It is not here; this one records what it was given:
+// one line per start in Hisgraph.log beside it, with the argument, the file named after "$",
+// whether that file exists and how many lines it holds.
 using System;
 using System.IO;
 using System.Reflection;

@@ -1,6 +1,7 @@
 // Stands in for IMSSwitch.IMSSwitch, the switch control of the IMSSwitch library that 004_ELLETRO
-// uses for its four outputs. Not served by any registry; built on 007's Switch, with only the
-// member 004 calls beyond it: Text_Off, the caption shown while the switch is off (Text while on).
+// and 006_TORLATO use for their outputs. Not served by any registry; built on 007's Switch, with
+// only the member they call beyond it: Text_Off, the caption shown while the switch is off (Text
+// while on).
 using System.Drawing;
 using System.Windows.Forms;
 

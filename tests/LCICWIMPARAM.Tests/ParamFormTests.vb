@@ -133,6 +133,8 @@ Public Class ParamFormTests
             Using p As New ProgramRun("", {Library("PARAM_a.txt", Param_File("SN-000123", "")), Library("PARAM_b.txt", Param_File("SN-000123", ""))})
                 p.WaitStarted()
                 Assert.Equal({"PARAM_a.txt", "PARAM_b.txt"}, p.Ui(Function() p.Form.LstBxParamFiles.Items.Cast(Of String)().ToArray()))
+                ' The names are drawn in the window's text colour, not in the white of the group box.
+                Assert.Equal(SystemColors.WindowText, p.Ui(Function() p.Form.LstBxParamFiles.ForeColor))
                 Select_File(p, 0)
                 Assert.Equal("PARAM_a.txt", p.Ui(Function() p.Form.txtSelectedFile.Text))
                 p.Ui(Sub() p.Form.LstBxParamFiles.SelectedIndex = 1)
@@ -171,6 +173,7 @@ Public Class ParamFormTests
             p.Ui(Sub() p.Form.BtnDownloadParameters.PerformClick())
             Assert.StartsWith("Attention!!!: The file ", p.Messages.Single())
             Assert.Contains("is not a valid parameters file.", p.Messages(0))
+            Assert.True(p.Ui(Function() p.Form.LstBxParamFiles.Enabled AndAlso p.Form.BtnBrowse.Enabled))
             Assert.Equal(-1.797693E+308, p.Register(15))
         End Using
     End Sub
@@ -223,6 +226,7 @@ Public Class ParamFormTests
             Assert.True(menu.Checked)
             p.Ui(Sub() menu.PerformClick())
             Assert.Equal("Current Reading (RS485 address = 5)", p.Ui(Function() p.Form.GrCurWeight.Text))
+            Assert.Equal("0.1", p.Ui(Function() p.Form.LbLResolution.Text))
             Assert.Empty(p.Messages)
             p.Type(p.Form.txtRS485address, "70")
             Assert.Equal("Value out of range [0, 64 ]", p.Ui(Function() p.Form.lblErrMessage.Text))

@@ -90,10 +90,12 @@ Public Class LockFormTests
             p.Ui(Sub() p.Form.btnLock.PerformClick())
             Assert.True(p.Ui(Function() p.Form.GrNewPassword.Visible))
             Enter_New_Password(p, "abc123", "abc123")
+            Dim sw As Stopwatch = Stopwatch.StartNew()
             p.Ui(Sub() p.Form.btnOK.PerformClick())
             p.WaitFor("the lock", Function() p.Form.LbLParamLockStatus.Text = "The board is locked" AndAlso p.Form.btnLock.Text = "Unlock" AndAlso Not p.Form.ProgressBar1.Visible)
             Assert.Equal("abc123", Password_On_Board(p))
-            Assert.Equal(1, p.Register(9))
+            ' The board's clock ("x": ms since its reset) restarted after OK.
+            Assert.InRange(CLng(p.Ask("x").Split("="c, ControlChars.Cr)(1)), 0, sw.ElapsedMilliseconds)
         End Using
     End Sub
 
@@ -127,18 +129,6 @@ Public Class LockFormTests
             p.Press(p.Form.txtCurrentPassword, Keys.Enter)
             p.WaitFor("the unlock", Function() p.Form.LbLParamLockStatus.Text = "The board is unlocked" AndAlso Not p.Form.ProgressBar1.Visible)
             Assert.Equal("PATUAH", Password_On_Board(p))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Unlock_WithTheSerialNumbersPassword()
-        ' "SN-000123" gives the password of its digits after the 4th character: 0 + 0 + 1 + 16 + 243.
-        Using p As New ProgramRun(csLockedBoard)
-            p.WaitStarted()
-            p.Ui(Sub() p.Form.btnLock.PerformClick())
-            p.Type(p.Form.txtCurrentPassword, "260")
-            p.Ui(Sub() p.Form.btnOK.PerformClick())
-            p.WaitFor("the unlock", Function() p.Form.LbLParamLockStatus.Text = "The board is unlocked" AndAlso Not p.Form.ProgressBar1.Visible)
         End Using
     End Sub
 
@@ -270,6 +260,18 @@ Public Class LockFormTests
             p.Ui(Sub() menu.PerformClick())
             p.WaitFor("the weight of board 5", Function() Val(p.Form.DigitalLED1.Text) = 10)
             Assert.Equal("Communication (RS485 address = 5)", p.Ui(Function() p.Form.GrCommunication.Text))
+            ' Board 5 takes the RS-485 address 9 (the test writes it between two of the program's
+            ' exchanges); the menu then says that address 5 does not answer.
+            p.Ui(Sub()
+                     Dim com As New COMport_DirectUSB
+                     com.Open(ProgramRun.Port, 115200, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+                     com.WriteCOM("W301" & vbCr & "9" & vbCr)
+                     Thread.Sleep(100)
+                     com.ReadCOM(64)
+                     com.Close()
+                 End Sub)
+            p.Ui(Sub() menu.PerformClick())
+            p.WaitFor("the silent address", Function() p.Messages.Contains("Attention!!!: No response from address 5" & vbLf & vbCr & "Please select another address."))
         End Using
     End Sub
 

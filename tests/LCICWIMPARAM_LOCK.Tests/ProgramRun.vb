@@ -166,9 +166,16 @@ Public Class ProgramRun
     End Sub
 
     ''' <summary>
-    ''' The board's register n, asked by the test itself once the program has stopped.
+    ''' The board's register n (see Ask).
     ''' </summary>
     Public Function Register(ByVal n As Integer) As Double
+        Return Double.Parse(Ask("R" & n & vbCr).Split(ControlChars.Cr)(1), Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' The board's reply to the command, asked by the test itself once the program has stopped.
+    ''' </summary>
+    Public Function Ask(ByVal command As String) As String
         [Stop]()
         Dim com As New COMport_DirectUSB
         com.Open(Port, 115200, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
@@ -176,10 +183,10 @@ Public Class ProgramRun
             ' What the board still sends to the stopped program is dropped first.
             Thread.Sleep(200)
             com.ClearInputBuffer()
-            com.WriteCOM("R" & n & vbCr)
+            com.WriteCOM(command)
             Thread.Sleep(100)
             Dim k As Integer = com.ReadCOM(64)
-            Return Double.Parse(com.InputStreamString.Substring(0, k).Split(ControlChars.Cr)(1), Globalization.CultureInfo.InvariantCulture)
+            Return com.InputStreamString.Substring(0, k)
         Finally
             com.Close()
         End Try

@@ -41,6 +41,10 @@ Public Class StaffTests
             w.WaitFor(Function() CInt(f.LbLZeroA2D_LC.Text) = 132500)
             Assert.Equal(0.08, CDbl(f.Gain_Final), 6)
             Assert.Equal(GlobalConsts.csLastFastDigitalCalibration, f.GrLastCalibration.Text)
+            ' The real mV/V is also the SIM record's (R31), which the next start reads.
+            w.Restart()
+            StepsTests.GoToStep(w, 2)
+            Assert.Equal(2.5, CDbl(w.Form.txtLoadCellOutput_SIM.Text))
         End Using
     End Sub
 

@@ -110,7 +110,7 @@ Public Class StepsTests
             Assert.Equal(130000, CInt(f.LbLZeroA2D_LC.Text))
             Assert.Equal("10", f.LbLGainStep1Val.Text)
             Assert.Equal("Truck1", f.LbLCalibrationNameD.Text)
-            Assert.True(CInt(f.LbLCounterD.Text) > 7)
+            Assert.Equal("8", f.LbLCounterD.Text)
         End Using
     End Sub
 

@@ -92,7 +92,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
 
                 Dim ret As Integer = ActivateNewAddress_New(i)
 
-                If ret = 0 Then
+                If ret < 0 Then
                     GlobalConsts.sFirstRS485Address = S_i_str
                     MessageBox.Show("No response from address " & GlobalConsts.sFirstRS485Address & _
                         vbLf & vbCr + "Please select another address.", "Attention!!!", MessageBoxButtons.OK)
