@@ -7,9 +7,6 @@ namespace JalveVex.Win.Widgets.Example {
     /// One of each widget, set up as the suite's forms set them.
     /// </summary>
     class ExampleForm : Form {
-        Oscilloscope scope = new Oscilloscope();
-        int tick = 0;
-
         ExampleForm() {
             Text = "JalveVex.Win.Widgets";
             ClientSize = new Size(900, 560);
@@ -57,6 +54,7 @@ namespace JalveVex.Win.Widgets.Example {
             progress.Value = 60;
             progress.Text = "Data are saving to file";
 
+            Oscilloscope scope = new Oscilloscope();
             scope.Size = new Size(300, 120);
             scope.BackColor = Color.Black;
             scope.ForeColor = Color.MistyRose;
@@ -97,15 +95,6 @@ namespace JalveVex.Win.Widgets.Example {
 
             panel.Controls.AddRange(new Control[] { led, button, light, progress, scope, thermometer,
                 matrix, new AnalogClock(), knob, gauge, meter, sliding, bar, slider, advanced, sw, new Toggle() });
-
-            // The scope draws a sine on ray 1 and a slower one on ray 2.
-            Timer timer = new Timer();
-            timer.Interval = 20;
-            timer.Tick += delegate {
-                tick++;
-                scope.MoveRays(100 + (int)(80 * Math.Sin(tick / 8.0)), 100 + (int)(40 * Math.Sin(tick / 30.0)));
-            };
-            timer.Start();
         }
 
         [STAThread]

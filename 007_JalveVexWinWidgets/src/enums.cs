@@ -3,24 +3,19 @@ namespace JalveVex.Win.Widgets
     using System;
     using System.ComponentModel;
 
-    /// <summary>
-    /// The frame InstrumentationControl draws round its work area (see Bevel). Two designers
-    /// cast a number, 3 and 8, where their twin designers name Raised and Flat3D, so those two
-    /// members keep places 3 and 8.
-    /// </summary>
     public enum BevelStyle
     {        
         None,
         Flat,
         Single,
-        Raised,
         Double,
+        Raised,
         Lowered,
         DoubleRaised,
         DoubleLowered, 
-        Flat3D,
         FrameRaised, 
         FrameLowered,
+        Flat3D,
         Depressed,
         Raised2,
         WellFrame,

@@ -11,15 +11,12 @@ using System.Windows.Forms;
 
 namespace MSCommLib
 {
-	/// <summary>The CommEvent values: what raised OnComm.</summary>
+	/// <summary>The CommEvent values: what raised OnComm (every port error is reported as a
+	/// framing error; 004 tells only received data from the rest).</summary>
 	public enum CommEventConstants
 	{
 		comEvReceive = 2,
-		comEventFrame = 1004,
-		comEventOverrun = 1006,
-		comEventRxOver = 1008,
-		comEventRxParity = 1009,
-		comEventTxFull = 1010
+		comEventFrame = 1004
 	}
 }
 
@@ -52,7 +49,6 @@ namespace AxMSCommLib
 		/// <summary>The port number n of COMn.</summary>
 		public short CommPort
 		{
-			get { return commPort; }
 			set
 			{
 				if (port.IsOpen) throw new InvalidOperationException("Port already open");
@@ -63,11 +59,6 @@ namespace AxMSCommLib
 		/// <summary>"baud,parity,data bits,stop bits", as "115200,n,8,1".</summary>
 		public string Settings
 		{
-			get
-			{
-				return string.Format("{0},{1},{2},{3}", port.BaudRate, "noems"[(int)port.Parity], port.DataBits,
-					port.StopBits == StopBits.Two ? "2" : port.StopBits == StopBits.OnePointFive ? "1.5" : "1");
-			}
 			set
 			{
 				string[] parts = value.Split(',');
@@ -125,18 +116,9 @@ namespace AxMSCommLib
 
 		private void Port_ErrorReceived(object sender, SerialErrorReceivedEventArgs e)
 		{
-			MSCommLib.CommEventConstants what;
-			switch (e.EventType)
-			{
-				case SerialError.Frame: what = MSCommLib.CommEventConstants.comEventFrame; break;
-				case SerialError.Overrun: what = MSCommLib.CommEventConstants.comEventOverrun; break;
-				case SerialError.RXOver: what = MSCommLib.CommEventConstants.comEventRxOver; break;
-				case SerialError.RXParity: what = MSCommLib.CommEventConstants.comEventRxParity; break;
-				default: what = MSCommLib.CommEventConstants.comEventTxFull; break;
-			}
 			MethodInvoker raise = delegate
 			{
-				commEvent = (short)what;
+				commEvent = (short)MSCommLib.CommEventConstants.comEventFrame;
 				if (OnComm != null) OnComm(this, EventArgs.Empty);
 			};
 			if (IsHandleCreated) BeginInvoke(raise); else raise();

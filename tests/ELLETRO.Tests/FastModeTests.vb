@@ -83,9 +83,8 @@ Public Class FastModeTests
         Using m As New Monitor()
             m.Form.txtAutoStopTime.Text = "x"
             m.Form.btnStart.PerformClick()
-            m.Passes(2)
-            Assert.False(File.Exists(Path.Combine(m.Folder, "DATA", "FileName.tmp")))
-            Assert.False(File.Exists(HisgraphLog(m)))
+            Assert.False(m.Form.Start_FastMode_Flag)
+            Assert.Equal("Invalid Data", m.Form.LbLErrorMessage.Text)
         End Using
     End Sub
 
