@@ -189,7 +189,10 @@ Partial Public Class FrmTORLATOS
             End If
             Are_data_changed()
             Dim sLibraryFile As String = Is_Lib_File_Free()
-            If sLibraryFile.EndsWith(".Lbr") Then Save_Library_File(sLibraryFile)
+            If sLibraryFile.EndsWith(".Lbr") Then
+                Save_Library_File(sLibraryFile)
+                btnLibrary.Enabled = True
+            End If
         Finally
             TimerMainLoop.Enabled = True
         End Try

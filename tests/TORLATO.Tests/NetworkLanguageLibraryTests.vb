@@ -107,19 +107,19 @@ Public Class NetworkLanguageLibraryTests
 
     <Fact>
     Public Sub Library_ListsTheFiles_ShowsOne_DeletesOne_AndItsParametersGoToTheBoard()
-        Dim files As String()() = {
-            New String() {"Library/Sugar.Lbr", Library_File("Sugar", "12.5")},
-            New String() {"Library/Salt.Lbr", Library_File("Salt", "7")}}
-        Using p As New TorlatoProgram(SubFormTests.csFillBoard, files)
+        Using p As New TorlatoProgram(SubFormTests.csFillBoard)
             p.Answer = Function(text) If(text.Contains("delete"), DialogResult.Yes, DialogResult.No)
             p.WaitStarted()
-            ' Saved to the board and, ticked, to the library as Beans.
+            ' An empty library: saved to the board and, ticked, to the library as Beans.
+            Assert.False(p.Ui(Function() p.Form.btnLibrary.Enabled))
             p.Ui(Sub() p.Form.ChkSave2Library.Checked = True)
             p.Type(p.Form.txtLibName, "Beans")
             p.Type(p.Form.txtSetpoint1, "14")
             p.Click(p.Form.btnSaveToBoard)
             Assert.Equal(14.0, p.Register(1101))
             Assert.True(p.Ui(Function() p.Form.btnLibrary.Enabled))
+            File.WriteAllText(Path.Combine(p.Folder, "Library", "Sugar.Lbr"), Library_File("Sugar", "12.5"))
+            File.WriteAllText(Path.Combine(p.Folder, "Library", "Salt.Lbr"), Library_File("Salt", "7"))
             p.Click(p.Form.btnLibrary)
             Dim library As Lib_Settings = p.Ui(Function() Application.OpenForms.OfType(Of Lib_Settings)().Single())
             Assert.Equal({"Beans.Lbr", "Salt.Lbr", "Sugar.Lbr"}, p.Ui(Function() library.Lst_bx_LibraryFiles.Items.Cast(Of String)().OrderBy(Function(n) n).ToArray()))
