@@ -142,15 +142,15 @@ namespace JalveVex.Win.Widgets {
             // A disabled button ignores clicks, including those from PerformClick and the Space
             // key.
             if (Enabled) {
-                // Writes the field rather than Checked, so this toggle raises no CheckedChanged
-                // and no repaint of its own.
+                // Goes through Checked, so this toggle raises CheckedChanged and requests a
+                // repaint.
                 if (Behaviour == ButtonBehaviour.CheckBox)
-                    _checked = !_checked;
+                    Checked = !Checked;
 
                 // Every other ButtonBase under the same parent is unchecked, whatever its
                 // Behaviour, so siblings act as one group. Their CheckedChanged events do fire.
                 if (Behaviour == ButtonBehaviour.RadioButton) {
-                    _checked = true;
+                    Checked = true;
                     if (Parent != null) {
                         foreach (Control c in Parent.Controls)
                             if (c != this && c is ButtonBase)
