@@ -83,8 +83,9 @@ namespace JalveVex.Win.Widgets
 
 			if (this.imageList != null)
 			{
-				// An index beyond the list skips the image and leaves the offset unchanged.
-				if (this.imageIndex < imageList.Images.Count)
+				// An index outside the list, -1 (none) too, skips the image and leaves the offset
+				// unchanged.
+				if (this.imageIndex >= 0 && this.imageIndex < imageList.Images.Count)
 				{
 					int imageX = captionRect.X+captionRect.Width/2-imageList.ImageSize.Width/2-(int)textSize.Width/2;
 					int imageY = captionRect.Y + captionRect.Height/2-imageList.ImageSize.Height/2;

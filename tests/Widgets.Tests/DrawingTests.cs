@@ -53,8 +53,14 @@ namespace JalveVex.Win.Widgets.Tests {
         /// so (30, 20) is on it either way. Pressed, the DimGray under the shifted face shows at
         /// the top left corner.
         /// </summary>
-        static Bitmap RenderButton(bool isChecked) {
+        static Bitmap RenderButton(bool isChecked, int imageIndex = 0) {
+            using (ImageList images = new ImageList())
             using (MultimediaButton b = new MultimediaButton()) {
+                if (imageIndex < 0) {
+                    images.Images.Add(new Bitmap(16, 16));
+                    b.ImageList = images;
+                    b.ImageIndex = imageIndex;
+                }
                 b.Size = new Size(60, 40);
                 b.Bevel.Style = BevelStyle.None;
                 b.Shape = ShapeKinds.Rectangle;
@@ -70,13 +76,16 @@ namespace JalveVex.Win.Widgets.Tests {
         [Fact]
         public void MultimediaButtonDrawsItsFaceAndLedAsPressedSays() {
             using (Bitmap up = RenderButton(false))
-            using (Bitmap down = RenderButton(true)) {
+            using (Bitmap down = RenderButton(true))
+            using (Bitmap none = RenderButton(false, -1)) {
                 Assert.Equal(Color.Blue.ToArgb(), up.GetPixel(10, 10).ToArgb());
                 Assert.Equal(Color.Lime.ToArgb(), up.GetPixel(30, 20).ToArgb());
                 Assert.Equal(Color.Blue.ToArgb(), down.GetPixel(10, 10).ToArgb());
                 Assert.Equal(Color.Red.ToArgb(), down.GetPixel(30, 20).ToArgb());
                 Assert.Equal(Color.DimGray.ToArgb(), down.GetPixel(0, 0).ToArgb());
                 Assert.NotEqual(Color.DimGray.ToArgb(), up.GetPixel(0, 0).ToArgb());
+                // ImageIndex -1 ("none") with an ImageList draws no image.
+                Assert.Equal(Color.Lime.ToArgb(), none.GetPixel(30, 20).ToArgb());
             }
         }
     }
