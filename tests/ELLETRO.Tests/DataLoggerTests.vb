@@ -3,7 +3,7 @@ Imports ELLETRO
 Imports Xunit
 
 ''' <summary>
-''' The data logger against the board stand-in (issue 9, job 2): its parameters, the live graph
+''' The data logger against the board stand-in: its parameters, the live graph
 ''' fed through MSComm, the log files and their copies in the history-graph format.
 ''' </summary>
 Public Class DataLoggerTests

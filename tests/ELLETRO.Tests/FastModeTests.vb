@@ -4,7 +4,7 @@ Imports ELLETRO
 Imports Xunit
 
 ''' <summary>
-''' Fast mode against the board stand-in (issue 9, jobs 1 and 4): the capture, its stop, the raw
+''' Fast mode against the board stand-in: the capture, its stop, the raw
 ''' data and graph files, Hisgraph (its stand-in records what it was given) and the line
 ''' algorithm table.
 ''' </summary>

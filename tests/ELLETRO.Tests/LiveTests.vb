@@ -4,7 +4,7 @@ Imports JalveVex.Win.Widgets
 Imports Xunit
 
 ''' <summary>
-''' The live monitor against the board stand-in (issue 8, jobs 3 to 9). The board weighs
+''' The live monitor against the board stand-in. The board weighs
 ''' (A2D - 120000) x 0.01 steps of 0.1 kg.
 ''' </summary>
 Public Class LiveTests

@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' WIM mode, LWM_Config.txt, the hidden APPL hello and the RS-485 address menu against the board
-''' stand-in (issue 9, jobs 3, 5, 6 and 7).
+''' stand-in.
 ''' </summary>
 Public Class ModeTests
 

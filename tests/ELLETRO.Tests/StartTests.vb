@@ -4,7 +4,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The start against the board stand-in: the board found and its version in the caption (with the
-''' baud-rate fallback), and its set-up read (issue 8, jobs 1 and 2).
+''' baud-rate fallback), and its set-up read.
 ''' </summary>
 Public Class StartTests
 

@@ -2,8 +2,7 @@ Imports System.IO
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Job 7 of issue 7: the language chosen from the language files, in effect at the next
-''' start.</summary>
+''' <summary>The language chosen from the language files, in effect at the next start.</summary>
 Public Class LanguageTests
 
     Private Shared Sub WriteControls(ByVal folder As String, ByVal welcome As String, ByVal ok As String)

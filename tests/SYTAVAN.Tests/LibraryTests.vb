@@ -2,7 +2,7 @@ Imports System.IO
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Job 3 of issue 7: the calibration library (files *.Lbr in the Library folder).</summary>
+''' <summary>The calibration library (files *.Lbr in the Library folder).</summary>
 Public Class LibraryTests
 
     ''' <summary>Writes a library file as the wizard does when it saves with "Save to Library".</summary>

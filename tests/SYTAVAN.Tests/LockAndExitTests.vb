@@ -2,8 +2,7 @@ Imports System.IO
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Jobs 7 and 8 of issue 6: the password of a locked board, suspend/resume, Back and
-''' Cancel.</summary>
+''' <summary>The password of a locked board, suspend/resume, Back and Cancel.</summary>
 Public Class LockAndExitTests
 
     ''' <summary>A board locked with the password "abc123" (3 characters a word from R2006).</summary>

@@ -1,7 +1,7 @@
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Job 4 of issue 7: the non-linear scale adjustment table (board V3.128 supports it):
+''' <summary>The non-linear scale adjustment table (board V3.128 supports it):
 ''' for each point the weight the board shows and the real weight; Ok gives the points' A2D and
 ''' the gains between them.</summary>
 Public Class NonLinearTests

@@ -1,7 +1,7 @@
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Job 6 of issue 7: a board found on the RS-485 bus by the address scan (stand-in board
+''' <summary>A board found on the RS-485 bus by the address scan (stand-in board
 ''' at address 5).</summary>
 Public Class Rs485Tests
 

@@ -2,7 +2,7 @@ Imports System.IO
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Jobs 1, 2, 5 and 8 of issue 7: fast digital calibration, and what the staff do behind
+''' <summary>Fast digital calibration, and what the staff do behind
 ''' the marker files (SIM record, serial number, hello, timing check) and the hidden keys.</summary>
 Public Class StaffTests
 

@@ -1,7 +1,7 @@
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Job 1 of issue 6: the wizard connects and loads the board's calibration into step 1.</summary>
+''' <summary>The wizard connects and loads the board's calibration into step 1.</summary>
 Public Class StartTests
 
     Public Shared ReadOnly Calibrated As String() = {"R1=2", "R3=10000", "R4=5000", "R8=120524", "R9=7", "R11=1430",

@@ -1,7 +1,7 @@
 Imports SYTAVAN
 Imports Xunit
 
-''' <summary>Jobs 2 to 6 and 8 of issue 6: the live reading and the wizard's steps, against a
+''' <summary>The live reading and the wizard's steps, against a
 ''' board calibrated with zero 120000, gain 0.01 and resolution 0.1 kg for 5000 kg.</summary>
 Public Class StepsTests
 
