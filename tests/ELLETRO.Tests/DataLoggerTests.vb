@@ -14,7 +14,7 @@ Public Class DataLoggerTests
             m.Form.MenuDataLoggerParam.PerformClick()
             Dim p As FrmDataLoggerParameters = Application.OpenForms.OfType(Of FrmDataLoggerParameters)().Single()
             For Each box As TextBox In {p.TxtGraphMaxWgt, p.TxtGraphMinWgt, p.txtLogMax, p.txtLogMin, p.TxtWgtSamplingRate_sec}
-                box.Text = CStr(New Dictionary(Of TextBox, String) From {{p.TxtGraphMaxWgt, "200"}, {p.TxtGraphMinWgt, "-20"}, {p.txtLogMax, "150"}, {p.txtLogMin, "-10"}, {p.TxtWgtSamplingRate_sec, "0.5"}}(box))
+                box.Text = New Dictionary(Of TextBox, String) From {{p.TxtGraphMaxWgt, "200"}, {p.TxtGraphMinWgt, "-20"}, {p.txtLogMax, "150"}, {p.txtLogMin, "-10"}, {p.TxtWgtSamplingRate_sec, "0.5"}}(box)
                 m.Leave(box)
             Next
             ' A graph top below its bottom is not saved; the form says so on closing.
@@ -50,8 +50,8 @@ Public Class DataLoggerTests
             Assert.Contains(lines, Function(l) l.EndsWith(" 10.0 w  "))
             Assert.Contains(lines, Function(l) l.EndsWith(" 24.5 T"))
             Dim name As String = Path.GetFileName(log)
-            For Each sFile As String In {"HG_", "HG_P_", "Copy_(1)_Of_", "Copy_(1)_Of_HG_"}
-                Assert.True(File.Exists(Path.Combine(folder, sFile & name)), sFile & name)
+            For Each prefix As String In {"HG_", "HG_P_", "Copy_(1)_Of_", "Copy_(1)_Of_HG_"}
+                Assert.True(File.Exists(Path.Combine(folder, prefix & name)), prefix & name)
             Next
             ' The monitor takes the board back after the graph.
             m.Load(131000)

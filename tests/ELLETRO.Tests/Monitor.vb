@@ -101,7 +101,7 @@ Public Class Monitor
         End If
     End Sub
 
-    ''' <summary>The program's own field or property, as it holds it.</summary>
+    ''' <summary>The program's own field, as it holds it.</summary>
     Public Function Field(ByVal name As String) As Object
         Return GetType(A2d_Weight).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Form)
     End Function

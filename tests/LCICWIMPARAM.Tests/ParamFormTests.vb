@@ -10,7 +10,7 @@ Imports Xunit
 Public Class ParamFormTests
 
     ''' <summary>
-    ''' A parameter file as the upload writes it, for the board SN-000123.
+    ''' A parameter file as the upload writes it, for the board with the given serial number.
     ''' </summary>
     Private Shared Function Param_File(ByVal serial As String, ByVal lines As String) As String
         Return "File name: PARAM_X" & vbCrLf & "Board Serial Number: " & serial & vbCrLf & "Board Version: LCIC-WIM_V3.128" & vbCrLf &
