@@ -10,7 +10,7 @@ Module ParamCommon
     ''' Also the progress units added per changed field; see Txt_box_Changed.
     ''' </summary>
     Public Const N_Flag_No As Integer = 10
-    Public Const N_Flag_N_Key As Integer = 11
+    Public Const N_Flag_N_Key As Integer = N_Flag_No + 1
 
     Public Function GetAutoDateTimeName(ByVal TodayDate As Date) As String
         Dim sData As String
