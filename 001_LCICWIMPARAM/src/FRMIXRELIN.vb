@@ -14,7 +14,7 @@ Imports Microsoft.Win32
         Public Sub New()
             MyBase.New()
             ' Every assignment in this constructor runs before InitializeComponent, so none of
-            ' them may touch a control declared below; those fields are still Nothing at this
+            ' them may touch a control of the form; those fields are still Nothing at this
             ' point.
             Flag_Selected_File_by_Key_Enter = False
             FileFromBrowse = ""

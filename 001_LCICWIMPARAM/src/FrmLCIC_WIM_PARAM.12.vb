@@ -102,8 +102,8 @@ Partial Public Class FrmLCIC_WIM_PARAM
     End Sub
 
     ''' <summary>
-    ''' Lists the parameter files of the program's PARAM-LIBRARY folder (sALL_Param_DIR), newest
-    ''' name last.
+    ''' Lists the parameter files of the program's PARAM-LIBRARY folder (sALL_Param_DIR), in name
+    ''' order.
     ''' </summary>
     Private Sub Show_param_dir()
         sALL_Param_DIR = sApplDir & "\" & csALL_PARAM
