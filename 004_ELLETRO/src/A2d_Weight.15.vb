@@ -56,11 +56,11 @@ loop_start:
         ' Each box not yet detected waits DelayPeriod ms. The loop also spaces the scan request
         ' and the read by up to 64 × 12 = 768 ms. Boxes are indexed 1 to 64.
         For i = 1 To 64
-            If Not CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor.Equals(ColChecked_And_Detected) Then
-                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColUnchecked
-                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).Refresh()
+            If Not F_SEL_RS485Address.chkAddressList(i).BackColor.Equals(ColChecked_And_Detected) Then
+                F_SEL_RS485Address.chkAddressList(i).BackColor = ColUnchecked
+                F_SEL_RS485Address.chkAddressList(i).Refresh()
                 Delay(DelayPeriod)
-                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColChecked_And_Not_Detected
+                F_SEL_RS485Address.chkAddressList(i).BackColor = ColChecked_And_Not_Detected
                 System.Windows.Forms.Application.DoEvents()
             End If
         Next
@@ -169,10 +169,10 @@ loop_start:
         Dim i As Integer
         Dim BackColorNeed As Color
         For i = sti To endi
-            BackColorNeed = CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor
+            BackColorNeed = F_SEL_RS485Address.chkAddressList(i).BackColor
             If Not BackColorNeed.Equals(ColChecked_And_Detected) Then
-                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).BackColor = ColChecked_And_Not_Detected
-                CType(F_SEL_RS485Address.chkAddressList(i), CheckBox).Refresh()
+                F_SEL_RS485Address.chkAddressList(i).BackColor = ColChecked_And_Not_Detected
+                F_SEL_RS485Address.chkAddressList(i).Refresh()
             End If
 
         Next i
@@ -201,9 +201,9 @@ Start:
                     ' ci2 stops parsing without a mark.
                     If iaddr >= ci2 Then
                         FixUnExistAddressess(ci2, iaddr)
-                        CType(F_SEL_RS485Address.chkAddressList(iaddr), CheckBox).BackColor = ColChecked_And_Detected
+                        F_SEL_RS485Address.chkAddressList(iaddr).BackColor = ColChecked_And_Detected
                         F_SEL_RS485Address.chkAddressList(iaddr).Checked = True
-                        CType(F_SEL_RS485Address.chkAddressList(iaddr), CheckBox).Enabled = False
+                        F_SEL_RS485Address.chkAddressList(iaddr).Enabled = False
                         ' TotalAddressNumber counts this scan only. The label shows the highest
                         ' count from any scan.
                         TotalAddressNumber += 1
