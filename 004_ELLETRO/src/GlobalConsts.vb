@@ -29,7 +29,7 @@ Public Module GlobalConsts
     ''' <summary>The PC's and the board's baud rates (R115) as the rate lists compare them.</summary>
     Public iBaudRateCurPC As Integer = 115200
     Public iBaudRateCurBrd As Integer = 115200
-    ''' <summary>The rates tried in turn when the board does not answer; index 0 is the fastest.</summary>
+    ''' <summary>True once the board has answered at the current baud rate; while False, a failed scan tries the next rate.</summary>
     Public Good_baudrate As Boolean
     Public Driver_TYPE As String = "COM"
     Public sShortPortName As String = ""

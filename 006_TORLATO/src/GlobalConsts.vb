@@ -153,7 +153,7 @@ Module GlobalConsts
     Public fResetInp4Time_min As Single = 0
     Public fResetInp4Time_max As Single = 3600
 
-    ' Set-points: the outputs' mode and value registers, R50i/W50i and R51i/W51i.
+    ' Set-points: the outputs' mode and value registers, R11i/W11i and R10i/W10i (Init_Setpoints).
     Public R_OutputMode(4) As String
     Public W_OutputMode(4) As String
     Public D_OutputMode(4) As String
