@@ -18,12 +18,6 @@ namespace IMSSwitch
 			set { textOff = value ?? ""; Invalidate(); }
 		}
 
-		protected override void OnCheckedChanged(System.EventArgs e)
-		{
-			base.OnCheckedChanged(e);
-			Invalidate();
-		}
-
 		protected override void Draw(Graphics g, Rectangle r)
 		{
 			base.Draw(g, r);
