@@ -209,6 +209,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
         Catch ex2 As Exception
             FileClose(iFileNo)
             System.Diagnostics.Debugger.Break()
+            Exit Sub
         End Try
 
 
@@ -309,6 +310,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                     FileClose(iFileNo)
                     ParametersFileIsBad(Param_txt)
                     Flag_Param_File_Is_Bad = True
+                    Flag_Download_param_Success = True
                     GoTo ExitAfterParamDownload
                 End If
 
@@ -522,6 +524,11 @@ ExitAfterParamDownload:
             txtSelectedFile.ReadOnly = True
 
         Catch ex As Exception
+            m_CommPort.Close()
+            lblErrMessage.Visible = False
+            LbLWrireVerifyStatus.Visible = False
+            txtWork3.BackColor = Color.White
+            ProgressBar1.Visible = False
             FileClose(iFileNo)
             Add_to_ErrorLogFileName("Sub:Write_AllParam()  ex:" & ex.Message)
         End Try
@@ -863,6 +870,7 @@ ReadChecking1:
                     GoTo ReadChecking1
                 End If
                 MessageBox.Show("LastCRcounter " & ikCRcounter, "", MessageBoxButtons.OK)
+                Exit Sub
             End If
 
             ' This keeps the text between the separator and the last CR. For example, "1066
