@@ -353,6 +353,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                 sIdentifier = sIdentifier + "0"
             Next
 
+            nSize = sIdentifier.Length
             GlobalConsts.GetWindowsDirectory(sIdentifier, nSize)
 
             ind = sIdentifier.IndexOf(Chr(0))
@@ -363,12 +364,16 @@ Partial Public Class FrmLCIC_WIM_PARAM
             sFTSER2KPath = sIdentifier + "\System32\Drivers\FTSER2K.SYS"
             sFTD2XXPath = sIdentifier + "\System32\Drivers\FTD2XX.SYS"
 
-            ' Returns "COM" or "NONE". After a caught exception it returns Nothing, which the
+            ' Returns "COM", "USB" or "NONE". After a caught exception it returns Nothing, which the
             ' caller handles as Case Else.
             If File.Exists(sFTSER2KPath) Then
                 Detected_Driver = " (detected: VCP (Virtual COM Port) Driver)"
                 Me.Text = Me.Text + Detected_Driver
                 GetLCIC_Driver_Type = "COM"
+            ElseIf File.Exists(sFTD2XXPath) Then
+                Detected_Driver = " (detected: Direct USB Driver)"
+                Me.Text = Me.Text + Detected_Driver
+                GetLCIC_Driver_Type = "USB"
             Else
                 GetLCIC_Driver_Type = "NONE"
             End If
@@ -632,7 +637,7 @@ TRY_Again:
                             If iPos >= 0 Then
                                 sCard_version = sCard_version.Substring(iPos)
                             Else
-                                Debugger.Break()
+                                If Debugger.IsAttached Then Debugger.Break()
                             End If
                         End If
                         Add_to_LogFile("Is_LCIC_Port sCard_version " + sCard_version)
