@@ -316,8 +316,8 @@ Partial Public Class FrmLCIC_WIM_PARAM
     End Function
 
     ''' <summary>
-    ''' Returns nothing while the form is hidden. Any path past that check returns True. With
-    ''' iType 0, a non-empty error label returns True before the loop runs.
+    ''' Returns nothing while the form is hidden. Past that check it returns True when a field is
+    ''' light gray. With iType 0, a non-empty error label returns True before the loop runs.
     ''' </summary>
     Private Function Are_data_changed(ByVal iType As Integer) As Boolean
         Dim bExistATx_Box_withLightGrayColor As Boolean
@@ -342,7 +342,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
         Next Ctl
 
-        Are_data_changed = True
+        Are_data_changed = bExistATx_Box_withLightGrayColor
 
     End Function
     Private Sub Create_Coll()
