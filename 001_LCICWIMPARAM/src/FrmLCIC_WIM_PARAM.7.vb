@@ -228,7 +228,7 @@ Aden:
     ''' <summary>
     ''' Asks the board at Rs485adr to answer "n" and checks the reply. Codes: 0 = four matching
     ''' replies in a row, 1 = a reply other than "#" + address + CR, 2 = more characters than that
-    ''' reply holds, 3 = the port threw. Callers in this class treat only 0 as success.
+    ''' reply holds, 3 = no reply or the port threw. Callers in this class treat only 0 as success.
     ''' </summary>
     Public Function Command_n_(ByVal Rs485adr As Integer) As Integer
         Dim fOutLen As Integer
@@ -264,6 +264,8 @@ Aden:
                     Else
                         Return (1) '_//_ not the same chars
                     End If
+                Else
+                    Return (3) 'no reply from the board
                 End If
                 Exit While
 Repeat:
