@@ -197,7 +197,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
             If Get_Response_From_LCIC(sCom34, iDelay, sResponse) Then
             End If
 
-            sResponse = sCom & Chr(13) & sResponse
+            sResponse = sCurResol & Chr(13) & sResponse
 
             sY = sResponse
             Dim iL As Integer = sResponse.Length
@@ -599,7 +599,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
     Sub Valid_Version_Test(ByVal sValid_Version As String)
         Dim i As Integer
         i = sValid_Version.IndexOf("CAW-mode")
-        Dim sBoadName As String = sValid_Version.Substring(0, i + 8)
+        Dim sBoadName As String = sValid_Version.Substring(0, Math.Min(i + 8, sValid_Version.Length))
         If i >= 0 Then
             sBoadName = sValid_Version.Substring(0, i + 8)
         Else
@@ -616,7 +616,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
             If i >= 0 Then
                 ' The board name ends at the first NUL character found between positions 12 and
                 ' 20.
-                For k As Integer = 12 To 20
+                For k As Integer = 12 To Math.Min(20, sValid_Version.Length - 1)
                     Dim ss As String = sValid_Version.Substring(k, 1)
                     If Asc(ss) = 0 Then
                         sBoadName = sValid_Version.Substring(0, k)
@@ -763,9 +763,9 @@ Partial Public Class FrmLCIC_WIM_PARAM
             End If
             LastPath = dlg.FileName
             io = LastPath.LastIndexOf(".")
-            ' The dot is searched over the whole path, so a dot in a folder name also suppresses
-            ' the ".txt" suffix.
-            If io < 0 Then LastPath = LastPath & ".txt"
+            ' Only a dot after the last backslash counts as an extension; otherwise the ".txt"
+            ' suffix is added.
+            If io <= LastPath.LastIndexOf("\") Then LastPath = LastPath & ".txt"
             If System.IO.File.Exists(LastPath) Then
                 Select Case MsgBox(LastPath & " already exists." & ControlChars.Cr & ControlChars.Cr & _
                                    "Do you want replace it?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2, dlg.Title)
