@@ -458,7 +458,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
             iFlag_End_Status = 0
             ProgressBar1.Maximum = iFinish
-            ProgressBar1.Value = 1
+            ProgressBar1.Value = Math.Min(1, iFinish)
             For ik = iStart To iFinish
                 If Flag_Cancel Then
 
@@ -531,10 +531,12 @@ Partial Public Class FrmLCIC_WIM_PARAM
                     Case Else
                         sStatus = "Process was terminated..."
                 End Select
+            Else
+                sStatus = "Normal"
             End If
             PrintLine(FileNum, sStatus)
-            m_CommPort.Close()
 Close_File:
+            m_CommPort.Close()
             FileClose(FileNum)
 
             ' A file from an aborted upload is deleted, so a partial table is never left in the
@@ -563,6 +565,10 @@ Close_File:
             gsShortFimeName = sShortNam
         Catch ex As Exception
             Add_to_ErrorLogFileName("Sub:Read_AllParam()  ex2.msg " & ex.Message)
+            btnUploadParameters.Enabled = True
+            BtnDownloadParameters.Enabled = True
+            If FileNum > 0 Then FileClose(FileNum)
+            m_CommPort.Close()
         End Try
 
     End Sub
