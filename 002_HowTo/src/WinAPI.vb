@@ -5,7 +5,7 @@ Module WinAPI
     ''' The string is marshalled by reference as an existing buffer, so the caller must pass a
     ''' string already padded to nSize characters for the path to be written into.
     ''' </summary>
-    <DllImport("kernel32", EntryPoint:="GetWindowsDirectoryA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByRef nSize As Integer) As Long
+    <DllImport("kernel32", EntryPoint:="GetWindowsDirectoryA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByVal nSize As Integer) As Integer
     End Function
 
     '************************************************************************
