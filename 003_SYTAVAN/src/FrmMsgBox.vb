@@ -107,7 +107,11 @@ Partial Public Class FrmMsgBox
             Else
                 Me.Width = k
             End If
-            LbLMsgText1.Width = Me.Width - LbLMsgText1.Left - LbLMsg(0).Left
+            If Ls > 0 Then
+                LbLMsgText1.Width = Me.Width - LbLMsgText1.Left - LbLMsg(0).Left
+            Else
+                LbLMsgText1.Width = Me.Width - 2 * LbLMsgText1.Left
+            End If
             For i = 0 To Ls - 1
                 LbLMsg(i).Width = Me.Width - 2 * LbLMsg(0).Left
             Next
@@ -115,7 +119,11 @@ Partial Public Class FrmMsgBox
 
             ' The buttons go one line height below the last line, and the form leaves three button
             ' heights under them.
-            btnOk.Top = LbLMsg(Ls - 1).Top + 2 * LbLMsg(Ls - 1).Height
+            If Ls > 0 Then
+                btnOk.Top = LbLMsg(Ls - 1).Top + 2 * LbLMsg(Ls - 1).Height
+            Else
+                btnOk.Top = LbLMsgText1.Top + 2 * LbLMsgText1.Height
+            End If
 
             btnYes.Top = btnOk.Top
             btnNo.Top = btnOk.Top
@@ -162,7 +170,7 @@ Partial Public Class FrmMsgBox
     End Sub
 
     Public Sub Do_Icon(ByVal IconN As String)
-        Dim ctr1 As PictureBox
+        Dim ctr1 As Control
         For Each ctr1 In Me.Controls
             If ctr1.Name = IconN Then
                 ctr1.Visible = True
