@@ -254,7 +254,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 Flag_No_Red_After_Calib = False
             End If
         Catch ex As Exception
-            System.Diagnostics.Debugger.Break()
+            MessageBox.Show("Error in btnNext__Click  " & ex.ToString)
         End Try
     End Sub
 
@@ -435,6 +435,8 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 btnReady.Enabled = False
                 LbLWarning.Text = CommonMessages.csInvalid_Data
                 LbLWarning.Visible = True
+                btnNext.Enabled = False
+                Invalid_sample_weight_Flag = True
                 Exit Sub
             End If
             ' Ready is offered only when the parameter-lock password was accepted.
