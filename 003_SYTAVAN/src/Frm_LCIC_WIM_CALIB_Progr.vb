@@ -616,7 +616,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Else
                 lastDigits = Right_VB7(StartResolution, 1)
                 If lastDigits = "0" Then
-                    FinalResolution = Left_VB7(StartResolution, 4)
+                    FinalResolution = Left_VB7(StartResolution, Len(StartResolution) - 1)
                     ' "0.10" with 2 decimals becomes "0.1" with 1 decimal.
                     FinalDecimal = CByte(StartDecimal - 1)
                 Else
