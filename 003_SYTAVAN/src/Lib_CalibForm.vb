@@ -144,8 +144,9 @@ Partial Public Class Lib_CalibForm
                 sLib_FilesSortedByDateZ_A(i) = sLib_FilesSortedByDateA_Z(i)
             Next
             Array.Reverse(sLib_FilesSortedByDateZ_A, 0, max_file_idx + 1)
-            ' The Z-A name list is the reverse of the A-Z list, in the order GetFiles returned the
-            ' files.
+            Array.Sort(sLib_FilesSortedByNameA_Z, 0, max_file_idx + 1)
+            Array.Sort(sLib_FilesSortedByNameZ_A, 0, max_file_idx + 1)
+            ' The Z-A name list is the reverse of the sorted A-Z list.
             Array.Reverse(sLib_FilesSortedByNameZ_A, 0, max_file_idx + 1)
             For i = 0 To max_file_idx
                 ' Strips the 20-character date prefix again, which leaves the same "name...date"
@@ -211,6 +212,8 @@ Partial Public Class Lib_CalibForm
                 ' Balance: " lines. Whether the zero balance box ends up visible is how the rest
                 ' of the form tells that a library carries a fast digital calibration.
                 If Param_Name = "IMS" Then
+                    Me.txtZeroBalance_REAL.Visible = False
+                    Me.LbLZeroBalance.Visible = False
                     'zero balance
                     If Not EOF(i_FL) Then
                         Input(i_FL, Buff_prm)
@@ -282,7 +285,8 @@ Partial Public Class Lib_CalibForm
                         Return False
                     End If
                 Case Else
-                    Exit Select
+                    GrBoxLibraryParameters.Visible = False
+                    MessageBox.Show(str_exc, Me.Text)
             End Select
         End Try
     End Function
@@ -426,7 +430,7 @@ Partial Public Class Lib_CalibForm
             End If
             ParamLockPW.Update_PW_Timeout()
         Catch ex As Exception
-            System.Diagnostics.Debugger.Break()
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text)
         End Try
     End Sub
     Private Sub btnSaveToBoard_Click(sender As Object, e As System.EventArgs) _
@@ -727,13 +731,13 @@ Partial Public Class Lib_CalibForm
                     ErrorValue = -101
                     bufErrMessag2 = sLib_File_Pb_Tooltip
                 Case "The process cannot acce"
-                    Tooltips.TipsSelected_Lib_file_Problem3 = _
+                    bufErrMessag2 = _
                            Tooltips.TipsSelected_Lib_file_Problem3.Replace("XXXXX", lbr__PATH_string)
                     GrBoxLibraryParameters.Visible = False
-                    LbL_Big_Lib_Message.Text = Tooltips.TipsSelected_Lib_file_Problem3
+                    LbL_Big_Lib_Message.Text = bufErrMessag2
                     LbL_Big_Lib_Message.Visible = Not GrBoxLibraryParameters.Visible
                     toolTip_Lib2.SetToolTip(Lst_bx_LibraryFiles, _
-                                            Tooltips.TipsSelected_Lib_file_Problem3)
+                                            bufErrMessag2)
                     ErrorValue = -102
                     FileClose(i_FL) 'mod at 04-40-11
                 Case Else
@@ -839,6 +843,7 @@ Partial Public Class Lib_CalibForm
     ''' master form text fields read with CSng must hold numbers, or CSng throws.
     ''' </summary>
     Public Sub Remember_Parameters_Before_LibraryNew()
+        If Flag_BL Then Exit Sub
         Flag_BL = True
         Dim fcurLoadCellmV_V_BL_old As Single
         Dim fCurZeroA2DBL_Old As Single
