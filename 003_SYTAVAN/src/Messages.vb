@@ -996,9 +996,9 @@ Friend Module Messages
         Read_1Ref_StringVariable(calibration_sourceFileNo, csMaxAppliedCapacity2, "csMaxAppliedCapacity2")
         Read_1Ref_StringVariable(calibration_sourceFileNo, csMaxAppliedCapacity3, "csMaxAppliedCapacity3")
         Read_1Ref_StringVariable(calibration_sourceFileNo, csMaxAppliedCapacity4, "csMaxAppliedCapacity4")
-        ' Two CRs are added in front after the read, so the file entry itself carries no leading
-        ' breaks.
-        csMaxAppliedCapacity4 = vbCr + vbCr + csMaxAppliedCapacity4
+        ' Any leading CRs are trimmed and two CRs are added in front after the read, so the file
+        ' entry itself carries no leading breaks.
+        csMaxAppliedCapacity4 = vbCr + vbCr + csMaxAppliedCapacity4.TrimStart(ChrW(13))
 
 
         Read_1Ref_StringVariable(calibration_sourceFileNo, sLbL_Put_a_Known_Weight, "sLbL_Put_a_Known_Weight")
