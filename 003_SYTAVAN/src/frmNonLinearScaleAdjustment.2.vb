@@ -250,7 +250,7 @@ Partial Public Class frmNonLinearScaleAdjustment
 
             ' The gain for the previous row only exists when there is a previous row, so row 0 has
             ' none.
-            If index >= 0 Then
+            If index > 0 Then
                 fData = Master_M_Form.fWGT_SPreal(index)
 
                 Txt_box_Changed(sender, CSng(Master_M_Form.fWGT_SPreal_Min), CSng(Master_M_Form.fWGT_SPreal_Max), fData)
