@@ -101,7 +101,7 @@ Partial Public Class frmNonLinearScaleAdjustment
                 Exit For
             End If
         Next
-        Return True
+        Return NLC_data_changed
     End Function
     Private Sub txtWGTcardbase_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtWGTcardbase.TextChanged
         Dim tag_value As Int32
