@@ -334,6 +334,10 @@ Partial Public Class frmNonLinearScaleAdjustment
         Me.TimerPic.Enabled = True
     End Sub
 
+    Private Sub DisposeIfSet(ByVal o As IDisposable)
+        If o IsNot Nothing Then o.Dispose()
+    End Sub
+
     Public Sub Create____Graph()
         Dim i As Integer = 0
         Dim SS As Integer
@@ -385,6 +389,12 @@ Partial Public Class frmNonLinearScaleAdjustment
             If Not Me.GrGraph.Visible Then Exit Sub
 
 
+            DisposeIfSet(m_Brush)
+            DisposeIfSet(m_BrushGen)
+            DisposeIfSet(m_BrushY)
+            DisposeIfSet(m_BrushX)
+            DisposeIfSet(m_BrushYgrid)
+            DisposeIfSet(m_BrushXgrid)
             mBrush1 = New Drawing.SolidBrush(m_Color1)
             mBrushGen = New Drawing.SolidBrush(m_ColorLG)
             m_Brush = mBrush1
@@ -392,7 +402,7 @@ Partial Public Class frmNonLinearScaleAdjustment
             m_BrushX = New Drawing.SolidBrush(m_ColorX)
             m_BrushYgrid = New Drawing.SolidBrush(m_ColorYgrid)
             m_BrushXgrid = New Drawing.SolidBrush(m_ColorXgrid)
-            bBrgrY = New Pen(m_BrushXgrid, 1)
+            bBrgrY = New Pen(m_BrushYgrid, 1)
             bBrgrX = New Pen(m_BrushXgrid, 1)
 
             bBr2 = New Pen(m_BrushX, 2)
@@ -417,6 +427,9 @@ Partial Public Class frmNonLinearScaleAdjustment
             bBr1 = New Pen(m_Brush, 2)
             bBrGen = New Drawing.Pen(m_BrushGen, 3)
 
+            DisposeIfSet(myGraphics)
+            DisposeIfSet(myYGraphics)
+            DisposeIfSet(myXGraphics)
             myGraphics = Me.picGraph.CreateGraphics
             myYGraphics = Me.PicYscale.CreateGraphics
             myXGraphics = Me.PicXscale.CreateGraphics
@@ -451,7 +464,9 @@ Partial Public Class frmNonLinearScaleAdjustment
                         ki = (Y2 - Y1) / (X2 - X1)
                         So2 = Y2 + ki * (PicW - X2)
                         So0 = PicW
-
+                    Else
+                        So2 = Y2
+                        So0 = X2
                     End If
                 End If
 
@@ -525,6 +540,13 @@ Partial Public Class frmNonLinearScaleAdjustment
             Me.GrGraph.Visible = True
         Catch ex As Exception
             App_To_ErrorLogFile("Sub: Create____Graph() ex=" & ex.Message, 1)
+        Finally
+            DisposeIfSet(bBr1)
+            DisposeIfSet(bBrGen)
+            DisposeIfSet(bBr2)
+            DisposeIfSet(bBr3)
+            DisposeIfSet(bBrgrY)
+            DisposeIfSet(bBrgrX)
         End Try
     End Sub
     Private Sub Lab_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
