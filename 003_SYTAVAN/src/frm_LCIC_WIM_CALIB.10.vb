@@ -415,7 +415,11 @@ Access2File:
 
             Flag_Do_LibCalib_Only = False
         Catch ex As Exception
-            Debugger.Break()
+            FileClose(Lib_fNumber)
+            If Flag_Do_LibCalib_Only Then
+                FileClose(Lib_fNumber_4_Only)
+            End If
+            MessageBox.Show(ex.Message, CommonMessages.cAttention, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
