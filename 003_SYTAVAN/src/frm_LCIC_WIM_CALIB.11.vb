@@ -408,7 +408,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
 
                 Return "0.000"
 
-            Case Delta_Zero_A2D_proc, 0.02F, 0.05F
+            Case 0.01F, 0.02F, 0.05F
 
                 Return "0.00"
 
