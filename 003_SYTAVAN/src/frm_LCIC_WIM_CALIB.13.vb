@@ -75,7 +75,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
         iPrev_RS485Address = iFirstRS485Address
         Dim i As Integer = 0
         Dim chState As System.Windows.Forms.CheckState
-        Dim iCurItem As Integer
+        Dim iCurItem As Integer = -1
         Dim iMenuIndex As Integer
         ' Addresses 1 to 64 map to MenuItem64(0) to MenuItem64(63), which must already have 64
         ' slots. Items exist only for checked addresses, and iMenuIndex keeps their menu positions
@@ -255,7 +255,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
     ''' <summary>
     ''' Each try sends "n" and waits 700 ms. For address 5 the expected reply is "#5" &amp; vbCr,
     ''' three characters. The result is 0 after four matching replies in a row, 1 on a different
-    ''' reply, 2 on a longer one and 3 on an exception.
+    ''' reply, 2 on a longer one or none and 3 on an exception.
     ''' </summary>
     Public Function Command_n_OLD(ByVal Rs485adr As Integer) As Integer
         Dim iCount As Integer
@@ -285,6 +285,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                     Command_n_OLD = 1
                     Exit Function
                 End If
+                Command_n_OLD = 2
                 Exit Do
             Loop
         Catch ex As Exception
@@ -435,7 +436,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 ' There is one rewrite and one re-read. A second mismatch ends the application.
                 Write_LCIC_WIM_6("W190" & vbCr & "12345" & vbCr, "190", LBLWork, "000000", sWriteResponse, pbProgress)
                 Read_LCIC_WIM3("R190" & vbCr, "0", LBLWork, "0", sResponse)
-                If sResponse.Substring(0, 12) <> sExpected.Substring(0, 12) Then
+                If sResponse.Length >= 12 AndAlso sResponse.Substring(0, 12) <> sExpected.Substring(0, 12) Then
                     ParamLockPW.Update_PW_Timeout()
                     MessageBox.Show(sE_SquareError, sCriticalError, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ParamLockPW.Update_PW_Timeout()
@@ -501,7 +502,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             If iRespLen >= iCmdLen Then
                 If sResponse.Substring(0, iCmdLen) = R_command_number Then
                     iOK = sValue.IndexOf("OK")
-                    If iOK > iCmdLen Then
+                    If iOK > iCmdLen + 1 Then
                         ' The value lies between the command number with its CR and the separator
                         ' before "OK". For "190" and the reply "190" & vbCr & "12345" & vbCr &
                         ' "OK", iOK = 10 and Substring(4, 5) gives "12345".
@@ -649,7 +650,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             ' The echoed command number goes in front of the value reply, so the value can be cut
             ' out by its offset. "190" & vbCr & "12.5" & vbCr & "OK" puts OK at 9, and
             ' Substring(4, 4) gives "12.5".
-            sResponse = sCommandPart1 & vbCr & sResponse
+            sResponse = sCommandNumber & vbCr & sResponse
             sValue = sResponse
             iOK = sResponse.Length
             iNumberLen = sCommandNumber.Length
