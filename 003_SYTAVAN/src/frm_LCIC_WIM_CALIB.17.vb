@@ -283,8 +283,10 @@ Partial Public Class frm_LCIC_WIM_CALIB
             ' value.
             Txt_Box.BackColor = Color.Yellow
             Read_LCIC_WIM(R_command, Txt_Box, sReadFormat, sResponse, sDefaultValue)
-            fTxtValue = Convert.ToSingle(Txt_Box.Text)
-            bReadAfterSave_Flag(iAddress) = 0
+            If Txt_Box.BackColor.Equals(Color.White) Then
+                fTxtValue = Convert.ToSingle(Txt_Box.Text)
+                bReadAfterSave_Flag(iAddress) = 0
+            End If
             Txt_Box.Tag = iAddress
         Else
 
