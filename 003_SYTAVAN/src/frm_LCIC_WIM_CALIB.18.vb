@@ -115,6 +115,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
 
         Catch ex As Exception
             Debugger.Break()
+            Throw
         End Try
 
         Get_DSP_float = CSng(Val1)
