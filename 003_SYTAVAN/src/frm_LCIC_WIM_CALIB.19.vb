@@ -199,6 +199,9 @@ Partial Public Class frm_LCIC_WIM_CALIB
             iCntBuf = 20
 
         End Try
+        If i_A2D_current = 0 Then
+            GoTo B1
+        End If
 
 
         iCntBuf = 40
@@ -461,7 +464,7 @@ lExit_reading:
                 PortCntrl_B = CStr(i_A2D_current)
                 Do_Sample_Weight(CInt(PortCntrl_B), Zero_A2D_Final)
             Else
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
             End If
             iCntBuf = 1101
             ' The filtered value shown in DLED_A2D, not the current reading, is compared with the
@@ -643,9 +646,13 @@ lB2:
     Private Sub TimerMainLoop_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerMainLoop.Tick
         ' The timer is stopped while the loop body runs because the body calls
         ' Application.DoEvents, and a tick handled then would re-enter Do_mainLoop. An exception
-        ' escaping the body leaves the timer stopped.
+        ' escaping the body is logged and the timer restarted.
         TimerMainLoop.Enabled = False
-        Do_mainLoop()
+        Try
+            Do_mainLoop()
+        Catch ex As Exception
+            App_To_ErrorLogFile("Sub: TimerMainLoop_Tick() ex=" & ex.Message, 1)
+        End Try
         TimerMainLoop.Enabled = True
 
 
