@@ -369,6 +369,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             End Try
         Catch ex As Exception
             sRes = sRes + "J"
+            Print_Exceptions(txtMaximumLoad.Name & " TextChanged " & sRes, ex.Message)
         End Try
     End Sub
     Private Sub txtLoadCellsCapacity_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLoadCellsCapacity.TextChanged
@@ -568,7 +569,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             End If
             ' The previous combo text is kept only if it equals one of the steps below the last.
             ' Otherwise the last, coarsest value is selected.
-            If d_resolution = CDbl(ControlText) Then Cur_res_found = True
+            If IsNumeric2(ControlText) AndAlso d_resolution = CDbl(ControlText) Then Cur_res_found = True
             ReDim Preserve ResolutionList_1(i_pos)
             ResolutionList_1(i_pos) = CStr(d_resolution_1)
             CbxResolution.Items.Add(ResolutionList_1(i_pos))
@@ -635,7 +636,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Case 5
                 Show_Step_5()
             Case Else
-                Print_Exceptions("CurStep = " + CStr(CurStep) + " not exists", "Show step number")
+                Print_Exceptions("CurStep = " + CStr(step_number) + " not exists", "Show step number")
                 Exit Sub
         End Select
     End Sub
