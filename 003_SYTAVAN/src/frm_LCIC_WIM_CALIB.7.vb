@@ -111,7 +111,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
     'The Routine gets Dir with path of Windows Dir
     'Then it looks for the "FTSER2K.SYS" Driver in System32\Drivers
     'which belongs to the Virtual Com Port ( VCP ).
-    'If found - Port Type = COM Port, else "NONE"
+    'If found - Port Type = COM Port, else "USB" if FTD2XX.SYS is found, else "NONE"
 #Region "Get LCIC_Driver_Type"
     Private Function GetLCIC_Driver_Type() As String
         Dim ex As Exception
@@ -131,6 +131,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                 WinDir = WinDir & "0"
             Next iAttempts
 
+            iBufferSize = WinDir.Length
             Call GetWindowsDirectory(WinDir, iBufferSize)
 
             iAttempts = WinDir.IndexOf(Chr(0))
@@ -141,12 +142,16 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Driver_File_VCP = WinDir & "\System32\Drivers\FTSER2K.SYS"
             Driver_File_CPL = WinDir & "\System32\Drivers\FTD2XX.SYS"
 
-            ' Only the VCP driver file decides the result; anything else gives "NONE".
+            ' The VCP driver file gives "COM", else the D2XX driver file gives "USB", else "NONE".
             If System.IO.File.Exists(Driver_File_VCP) Then
                 Detected_Driver = " (detected: VCP (Virtual COM Port) Driver)"
                 Me.Text = Me.Text & Detected_Driver
 
                 Return "COM"
+            ElseIf System.IO.File.Exists(Driver_File_CPL) Then
+                Detected_Driver = " (detected: Direct USB Driver)"
+                Me.Text = Me.Text & Detected_Driver
+                Return "USB"
             Else
                 Return "NONE"
             End If
@@ -192,6 +197,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
     Private Function LCIC_WIM_is_detected() As Boolean
 
         Dim iatt As Integer
+        Dim iFoundPort As Integer = 0
 
         ' The checked-list items are 0-based and the ports 1-based. The loop does not stop at the
         ' first match, so the last matching port wins. m_IsLCICFound is only ever set True here,
@@ -202,10 +208,12 @@ Partial Public Class frm_LCIC_WIM_CALIB
                     If Is_LCIC_Port(iatt + 1) Then
                         m_IsLCICFound = True
                         m_LCICPort = iatt + 1
+                        iFoundPort = iatt + 1
                     End If
                 End If
             End If
         Next iatt
+        If iFoundPort > 0 Then m_LCICPort = iFoundPort
 
         Return m_IsLCICFound
     End Function
@@ -786,7 +794,10 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Progress_Bar1.Visible = False
 
         Catch exn As Exception
-            Stop
+            App_To_ErrorLogFile("Sub: Do_Calibration() Step " & CStr(current_Step) & ": " & exn.Message, 1)
+            btnLibrary.Enabled = True
+            Progress_Bar1.Visible = False
+            MessageBox.Show(exn.Message, CommonMessages.cAttention, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
 
