@@ -422,8 +422,8 @@ Partial Public Class A2d_Weight
                         bb = Not btnStartSave2file.Visible
                         btnStartSave2file.Visible = bb
                         btnStartSave2file.Enabled = bb
-                        ' Hiding the save button while the board is suspended keeps Suspend/Resume
-                        ' visible and asks for Resume first.
+                        ' While the board is suspended nothing is hidden: the save button comes back
+                        ' (still disabled) and Resume is asked for first.
                         If Not bb Then
                             If btnSuspendResume.Text = csCont Then
                                 '<<<Board is in status Suspend
@@ -431,6 +431,7 @@ Partial Public Class A2d_Weight
                                 Str__ += "First click 'Resume'" & vbCrLf
                                 Str__ += "and then type 'CTRL+I' again." & vbCrLf
                                 MessageBox.Show(Str__, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                                btnStartSave2file.Visible = True
                                 btnSuspendResume.Visible = True
                             Else
                                 btnSuspendResume.Visible = False
@@ -496,7 +497,7 @@ Partial Public Class A2d_Weight
                     ptrFirstSpace = sRespGetData.IndexOf("OK")
 
                     Dim s_1 As String
-                    If ptrFirstSpace > length Then
+                    If ptrFirstSpace > length + 1 Then
                         ' Takes the text between the echoed command and "OK", with one space on
                         ' each side. For "w31 30 OK" with R_command_number "w31", length is 3 and
                         ' "OK" is at 7, so Substring(4, 2) gives "30".
