@@ -285,6 +285,7 @@ Partial Public Class A2d_Weight
         '3 - LCW is not in XXX mode
         Dim iReadFromCOM As Integer
         Dim iWaiting_Timeout As Integer
+        Dim iWaited As Integer = 0
         Dim iSleepResponse As Integer = cSR800
         Dim iWaiting_Timeout_after_Exit As Integer
         Dim iSleepAfterTry As Integer = cSR200
@@ -362,9 +363,9 @@ Partial Public Class A2d_Weight
                     ' The 200 ms pause follows "t" before the first "x" is sent.
                     Thread.Sleep(cSR200)
 
-                    ' This loop ends only when a reply contains "Exit from" or "ms=", or when an
-                    ' exception moves to the recovery loop below. There is no retry limit.
-                    While True
+                    ' This loop ends when a reply contains "Exit from" or "ms=", after about
+                    ' iWaiting_Timeout ms, or when an exception moves to the recovery loop below.
+                    While iWaited < iWaiting_Timeout
                         m_CommPort.WriteCOM("x")
                         If A2D_WGT_Flag Then
                             LbLErrorMessage.Text = "Wait please!..."
@@ -375,6 +376,7 @@ Partial Public Class A2d_Weight
                             Me.Refresh()
                         End If
                         Thread.Sleep(iSleepResponse)
+                        iWaited += iSleepResponse + 150 + iSleepAfterTry
                         iReadFromCOM = m_CommPort.ReadCOM(50)
                         Thread.Sleep(150)
                         If iReadFromCOM > 0 Then
@@ -402,9 +404,11 @@ Partial Public Class A2d_Weight
                     ' by 10 per attempt but never reaches its maximum.
                     m_CommPort.Close()
                     m_CommPort.Open(Me.m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
-                    While True
+                    iWaited = 0
+                    While iWaited < iWaiting_Timeout
                         m_CommPort.WriteCOM("x")
                         Thread.Sleep(iSleepResponse)
+                        iWaited += iSleepResponse + iSleepAfterTry
                         Try
                             iReadFromCOM = m_CommPort.ReadCOM(50)
                         Catch ex2 As Exception
@@ -474,7 +478,7 @@ Partial Public Class A2d_Weight
             If iFlagRead = False Then Exit While
 
             iSRN = sResponse.Length
-            If sResponse.Substring(0, iSymbols_at_R_command_number) = sR_command_number Then
+            If sResponse.Length >= iSymbols_at_R_command_number AndAlso sResponse.Substring(0, iSymbols_at_R_command_number) = sR_command_number AndAlso sResponse.LastIndexOf(vbCr) > iSymbols_at_R_command_number Then
                 Dim LastImgrDevCtrl As Integer
                 Dim s_Correct_responseCmd As String
                 LastImgrDevCtrl = sResponse.LastIndexOf(vbCr)
@@ -560,7 +564,7 @@ Partial Public Class A2d_Weight
             iFlagRead = Get_Response_From_LCIC(R_command, 25, sResponse)
             If iFlagRead = True Then
                 iSRN = sResponse.Length
-                If sResponse.Substring(0, iSymbols_at_R_command_number) = R_command_number Then
+                If sResponse.Length >= iSymbols_at_R_command_number AndAlso sResponse.Substring(0, iSymbols_at_R_command_number) = R_command_number Then
                     iLastImgrDevCtrl = sResponse.LastIndexOf(vbCr)
                     iLscrCmd = sResponse.LastIndexOf("e")
                     ' A well-formed reply ends in an exponent whose "e" sits four characters
@@ -588,6 +592,7 @@ Partial Public Class A2d_Weight
                             Continue While
                         End If
                         DoStop()
+                        Exit While
                     End If
                     If iCntCh > 0 Then
                         DoStop()
