@@ -377,6 +377,9 @@ Partial Public Class A2d_Weight
             End If
         Else
             SpikeCounter = 0
+            StartSpikeSum = 0
+            MaxStartSpike = NewValue
+            MinStartSpike = NewValue
         End If
     End Sub
 
@@ -520,8 +523,8 @@ Partial Public Class A2d_Weight
                     ' The current message is pushed, and also kept in LastErrorMsg, before being
                     ' replaced by the setpoint notice. It is replaced only when the notice is not
                     ' already showing.
-                    If LbLErrorMessage.Text <> "" Then Send_To_Stack_Push_ErrMsg(LbLErrorMessage.Text)
                     If LbLErrorMessage.Text <> cSetpointMsg Then
+                        If LbLErrorMessage.Text <> "" Then Send_To_Stack_Push_ErrMsg(LbLErrorMessage.Text)
                         LastErrorMsg = LbLErrorMessage.Text
                         LbLErrorMessage.Text = cSetpointMsg
                     End If
