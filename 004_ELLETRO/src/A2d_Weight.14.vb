@@ -17,7 +17,7 @@ Partial Public Class A2d_Weight
 
         GlobalConsts.iFirstRS485Address = GlobalConsts.iFirstRS485Address
         GlobalConsts.iPrev_RS485Address = GlobalConsts.iFirstRS485Address
-        iStrtPs = 0
+        iStrtPs = -1
         For iLoop = 0 To 63
             Indicate_Pressed_Fault = GlobalConsts.F_SEL_RS485Address.ChkLstbxRS485Address.GetItemCheckState(iLoop)
             If Indicate_Pressed_Fault = CheckState.Checked Then
