@@ -280,8 +280,8 @@ Start:
         'Return 0-3   2-not bytes  Rs485adr = From 1 to 64
         Dim iInpBytes As Integer
         ' The board is expected to echo "#<address>" + CR. Return 2 means more bytes than the
-        ' echo, 1 means a different reply, 0 means the echo matched on four reads in a row, and 3
-        ' means an exception.
+        ' echo or none, 1 means a different reply, 0 means the echo matched on four reads in a
+        ' row, and 3 means an exception.
         Dim s1 As String = "#" & Rs485adr & vbCr
         Dim len1 As Integer = s1.Length, ikey As Integer
 
@@ -307,7 +307,7 @@ Start:
                     Return 1
                 End If
             Else
-
+                Return 2
             End If
 
         Catch ex As Exception
@@ -800,7 +800,7 @@ Start:
 
                 'Close but not good start 07.09.09
                 MSG = MSG.Substring(ipos2 + 1, ipos3 - ipos2 - 2)     ' 10.09.09
-                If IsNumeric2(MSG) Then txtControl.Text = System.Convert.ToSingle(MSG).ToString(sResponseFormat) Else txtControl.Text = MSG
+                If IsNumeric2(MSG) Then txtControl.Text = System.Convert.ToSingle(MSG, System.Globalization.CultureInfo.InvariantCulture).ToString(sResponseFormat) Else txtControl.Text = MSG
             End If
 
         Catch ex As Exception
