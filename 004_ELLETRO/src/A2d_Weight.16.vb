@@ -165,7 +165,9 @@ Partial Public Class A2d_Weight
         If IsFound Then Return iX
         ' Reached only when iX is not strictly between two neighbouring entries, including when it
         ' equals an entry.
-        Return iB__SR(ib + 1)
+        If iX <= iB__SR(0) Then Return iB__SR(0)
+        If iX >= iB__SR(15) Then Return iB__SR(15)
+        Return iX
 
 
     End Function
