@@ -86,7 +86,7 @@ Partial Public Class A2d_Weight
 
                 ' A copy is requested by raising CurGraph.CopyLogFileCounter. The log is closed
                 ' first so the copy holds every line printed so far.
-                If iCopyLogFileCounter < CurGraph.CopyLogFileCounter Then
+                If iCopyLogFileCounter < CurGraph.CopyLogFileCounter AndAlso iBG > 0 Then
 
                     FileClose(iFL_RT)
 
@@ -197,7 +197,7 @@ Partial Public Class A2d_Weight
                             If Temp_str2 = "?" Then iRT_W_Counter = iRT_W_Counter + 1
                             ' The log file is created only on the first weight reply, so its name
                             ' carries the time the first weight was read.
-                            If iBG = 1 Then
+                            If iBG = 1 And Temp_str2 = "?" Then
                                 bStartLog = DateTime.Now
                                 StartDataLoggerDateTime = bStartLog
 
@@ -414,6 +414,9 @@ Partial Public Class A2d_Weight
                         Return ""
                     Else
                         DoStop()
+                        If Str0 = "-" Then
+                            iNeg = 1
+                        End If
                     End If
                 End If
             End If
@@ -586,7 +589,7 @@ Partial Public Class A2d_Weight
                 Read_String = LineInput(iFile)
                 sSelectedRange = Read_String.Substring(7).Trim
                 If Not IsNumeric2(sSelectedRange) Then
-                    iSelectedRange = CInt(sSelectedRange)
+                    iSelectedRange = 3
                 Else
                     iSelectedRange = CInt(sSelectedRange)
                 End If
