@@ -202,8 +202,9 @@ Partial Public Class A2d_Weight
 		Dim si As String, siFNum As String
 		iFnum = FreeFile() ' Get unused file number.
 		FileOpen(iFnum, sFileName, OpenMode.Output) ' Create file name.
+		Try
 		EndDateTime = Date.Now
-		If CurGraph.TxtMaxTime.Text > CurGraph.TxtMinTime.Text Then
+		If CDbl(CurGraph.TxtMaxTime.Text) > CDbl(CurGraph.TxtMinTime.Text) Then
 			' Example: a max of 12 and a min of 2 give 10000 ms, and the start time is set that
 			' far before now.
 			Contin_ms = (CurGraph.TxtMaxTime.Text - CurGraph.TxtMinTime.Text) * 1000
@@ -260,6 +261,9 @@ Partial Public Class A2d_Weight
 		Dim array1(0) As System.Int32
 		array1(0) = iFnum
 		FileClose(array1)
+		Finally
+			FileClose(iFnum)
+		End Try
 		' With fewer than 10 readings, the file is still written but the viewer is not started.
 		If iTotalReadings < 10 Then
 		Else
