@@ -341,6 +341,26 @@ Partial Public Class A2d_Weight
         Loop
         FileClose(iVerticalOrHorizonalDataW_HisFormatFileNumber)
 
+        ' The last window, opened by the last closing sample (or by sample 1), is written here.
+        If (Not FlagLess_Then_11_Weight_Samples) AndAlso iCounterWgtSampl_in_4_W_Files > 0 Then
+            If iLast_lowest_Weight_Sample < iLast_Highest_Weight_Sample Then
+                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                   CStr(iLast_lowest_Weight_Sample) + " " + _
+                   Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
+                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                    CStr(iLast_Highest_Weight_Sample) + "  " + _
+                    Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
+            Else
+                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                    CStr(iLast_Highest_Weight_Sample) + "  " + _
+                    Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
+                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                    CStr(iLast_lowest_Weight_Sample) + " " + _
+                    Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
+            End If
+            iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles = iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles + 1
+        End If
+
         ' Footers need Total_History_Start. When it is zero, the files are closed without footers.
         If Total_History_Start > 0 Then
             Total_History_Time_ms = GetTickCount_Ext() - Total_History_Start
@@ -350,9 +370,9 @@ Partial Public Class A2d_Weight
             If FlagLess_Then_11_Weight_Samples Then
                 Print_Foot_4_Graph_file(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, StartDataLoggerDateTime, Total_History_Time_ms, iCounter_History_and_T_and_W_Graphs, Cbx_Unit.Text)
             Else
-                ' Without the flag, the Prev file holds two lines per closed window, plus one.
+                ' Without the flag, the Prev file holds two lines per window, the last one included.
                 ' Keep this in step with the two PrintLine calls made per window.
-                Print_Foot_4_Graph_file(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, StartDataLoggerDateTime, Total_History_Time_ms, 2 * iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles + 1, Cbx_Unit.Text)
+                Print_Foot_4_Graph_file(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, StartDataLoggerDateTime, Total_History_Time_ms, 2 * iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles, Cbx_Unit.Text)
             End If
 
             If iRT_T_Counter > 10 Then
@@ -799,10 +819,10 @@ Partial Public Class A2d_Weight
                     Me.Refresh()
                     Return True
                 End If
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
             End If
         Catch ex As Exception
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
         End Try
         Me.Text = "????"
         Return False
