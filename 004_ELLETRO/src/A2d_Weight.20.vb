@@ -238,12 +238,15 @@ Partial Public Class A2d_Weight
                 End If
 
             Catch ex As Exception
+                Print_Log_A2D_Wgt("iLoopPlace = " & iLoopPlace & "   msg " & ex.Message)
+                If Flag_Scan_IOWA2DAOT = 1 Then GoTo out
             End Try
 
             Try
                 Prev_Output_Status_String = Cur__Output_Status_String
-                ' Unlike the input read, this loop has no count or delay. It repeats until
-                ' Card_was_Reset returns False.
+                ' Like the input read, there are at most five reads when the card keeps reporting
+                ' a reset, with 100 ms between them.
+                Dim iReadOutput_Status_Counter As Integer = 0
                 Do
                     Cur__Output_Status_String = Read_I_O_Status("O")
                     iLoopPlace = 160
@@ -252,6 +255,10 @@ Partial Public Class A2d_Weight
                     Else
                         Exit Do
                     End If
+                    iReadOutput_Status_Counter += 1
+                    If iReadOutput_Status_Counter >= 5 Then Exit Do
+                    System.Windows.Forms.Application.DoEvents()
+                    Delay(100)
                 Loop
 
                 If Cur__Output_Status_String.Length >= 4 Then
@@ -644,7 +651,7 @@ OutRT:
         End If
 
         OnePointTime = Frm_WimModeForm.LbLOnePointTimeMS.Text
-        If OnePointTime.IndexOf("_ERR") > 0 Then
+        If OnePointTime.IndexOf("_ERR") >= 0 Then
         Else
             Dim fOnePointTimeMS As Single = CSng(GetDataOPT(1))
             iDown = CInt(GetDataOPT(3))
