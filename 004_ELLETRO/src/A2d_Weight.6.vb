@@ -168,7 +168,6 @@ Partial Public Class A2d_Weight
     Private Function GetLCIC_Driver_Type() As String
         Dim sOut As String
         Dim j As Integer
-        Dim LoadLowerBound As Integer
         Try
             Dim sWindowsPath As String
             For j = 1 To 255
@@ -177,7 +176,7 @@ Partial Public Class A2d_Weight
 
             ' Everything from the first Chr(0) on is cut away. If no Chr(0) is found, Substring(0,
             ' -1) throws and the catch shows "Stop 1".
-            GlobalConsts.GetWindowsDirectory(sWindowsPath, LoadLowerBound)
+            GlobalConsts.GetWindowsDirectory(sWindowsPath, sWindowsPath.Length)
             j = sWindowsPath.IndexOf(Chr(0))
             sWindowsPath = sWindowsPath.Substring(0, j)
             Dim k As Integer
@@ -187,13 +186,17 @@ Partial Public Class A2d_Weight
             Dim sFileNew As String
             sFileNew = sWindowsPath + "\System32\Drivers\FTSER2K.SYS"
             sFileName = sWindowsPath + "\System32\Drivers\FTD2XX.SYS"
-            ' Only the VCP driver file decides the result. If an exception occurs, sOut stays
-            ' Nothing rather than "NONE".
+            ' The VCP driver file gives "COM", else the D2XX driver file gives "USB". If an
+            ' exception occurs, sOut stays Nothing rather than "NONE".
             If System.IO.File.Exists(sFileNew) Then
                 Detected_Driver = " (detected: VCP (Virtual COM Port) Driver)"
                 Me.Text = Me.Text + Detected_Driver
 
                 sOut = "COM"
+            ElseIf System.IO.File.Exists(sFileName) Then
+                Detected_Driver = " (detected: Direct USB Driver)"
+                Me.Text = Me.Text + Detected_Driver
+                sOut = "USB"
             Else
                 sOut = "NONE"
             End If
@@ -218,20 +221,14 @@ Partial Public Class A2d_Weight
             End If
             GlobalConsts.Virtual_LCIC_Flag = True
             response = MessageBox.Show("No free LCIC detected." & vbCrLf & _
-            "Possibly card in use by another application or none is connected.", _
-             "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
-            End_Application()
-            response = MessageBox.Show("No free LCIC detected." & vbCrLf & _
                         "Possibly card in use by another application or none is connected.", _
                          "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2)
 
             If response = System.Windows.Forms.DialogResult.No Then
                 m_CommPort.Close()
-                End_Application()
                 Exit While
             End If
         End While
-        End_Application()
         response = MessageBox.Show("No free LCIC detected." & vbCrLf & _
                     "Possibly card in use by another application or none is connected." & vbCrLf & _
                     "Do you want to continue in Demo mode?", _
@@ -261,6 +258,7 @@ Partial Public Class A2d_Weight
             PortType = "USB"
         End If
 
+        clstPorts.Items.Clear()
         For PortNumber = 1 To PortTotal
             ' List index is port number minus 1 everywhere these items are used.
             clstPorts.Items.Add(PortType & PortNumber, False)
@@ -303,6 +301,7 @@ Partial Public Class A2d_Weight
     Private Function LCIC_WIM_is_detected() As Boolean
 
         Dim I As Integer
+        Dim iFoundPort As Integer = 0
         ' Every checked port is tested, so if several cards answer, m_LCICPort is set to the last
         ' one found. m_IsLCICFound is never cleared here.
         For I = 0 To RealMaxNumberOfPorts - 1
@@ -311,11 +310,13 @@ Partial Public Class A2d_Weight
                     If Is_LCIC_Port(I + 1) = True Then
                         m_IsLCICFound = True
                         m_LCICPort = I + 1
+                        iFoundPort = I + 1
                     Else
                     End If
                 End If
             End If
         Next
+        If iFoundPort > 0 Then m_LCICPort = iFoundPort
         Return (m_IsLCICFound)
     End Function    '  Private Function LCIC_WIM_is_detected() As Boolean
 
@@ -469,13 +470,13 @@ Read_Revision:
                                         End If
                                     Else
                                         ' A LOCKED reply sets Flag_Locked_Forever, and "V" is sent
-                                        ' again while the lock status is not negative.
+                                        ' again while the lock status is not negative, up to five sends.
                                         If sCard_version.IndexOf("LOCKED") >= 0 Then
                                             Flag_Locked_Forever = True
-                                            If iLockedForever >= 0 Then
+                                            If iLockedForever >= 0 And OpenCounter < 5 Then
                                                 GoTo Read_Revision
                                             End If
-                                            System.Diagnostics.Debugger.Break()
+                                            If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
                                         End If
                                         Print_Log_A2D_Wgt("Is_LCIC_Port(): If kV >= 0 Then (else)")
                                     End If
