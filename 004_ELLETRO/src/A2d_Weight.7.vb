@@ -206,7 +206,7 @@ Partial Public Class A2d_Weight
                         sFirstForwardLine = sFirstForwardLine
                         ' The 13-character prefix is compared with the 13-character tag
                         ' "m_strMinWgtIN". Every other non-numeric header line is skipped.
-                        If Not (sFirstForwardLine.Substring(0, cB__SR004000) = "m_strMinWgtIN") Then
+                        If sFirstForwardLine.Length < cB__SR004000 OrElse Not (sFirstForwardLine.Substring(0, cB__SR004000) = "m_strMinWgtIN") Then
                             Continue Do
                         Else
                             ' The tag starts a fixed block of eight lines, the last being
@@ -284,7 +284,7 @@ Partial Public Class A2d_Weight
                 iProgress_Bar_divider = CInt(NumberOf_Wgt / 50)
                 If iProgress_Bar_divider < 1 Then iProgress_Bar_divider = 1
                 ProgressBar0.Value = 0
-                ProgressBar0.Maximum = ProgressBar0.Maximum
+                If NumberOf_Wgt > 0 Then ProgressBar0.Maximum = NumberOf_Wgt
                 Dim nCntr_Last_Received_Val As Integer
                 Dim nCntr_LastEntered As Integer, nLen_LastEnteredVal As Integer, nLen_LastEntered_prevm1 As Integer
                 Dim sLastEnteredVal As String
@@ -361,10 +361,9 @@ Partial Public Class A2d_Weight
                             ' -99999 and 99999.
                             If Last_Wgt_OUT < fLast_read Then
                                 Last_Wgt_OUT = fLast_read
-                            Else
-                                If delta_WgtOUTIN > fLast_read Then
-                                    delta_WgtOUTIN = fLast_read
-                                End If
+                            End If
+                            If delta_WgtOUTIN > fLast_read Then
+                                delta_WgtOUTIN = fLast_read
                             End If
 
                             ' With a positive threshold, readings below it are not written and
@@ -619,6 +618,9 @@ Continue1:
                 StartSpikeFilter_Flag = False
             End If
         Catch eSum As Exception
+            If InFileNum > 0 Then FileClose(InFileNum)
+            If ShowFileNum > 0 Then FileClose(ShowFileNum)
+            If SendFileNum > 0 Then FileClose(SendFileNum)
         End Try
         ' Also reached after any exception caught above, so True does not prove both files were
         ' completed.
