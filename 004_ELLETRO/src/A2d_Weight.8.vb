@@ -101,20 +101,19 @@ Partial Public Class A2d_Weight
             '4: write NumberOf_Wgt
             Dim dummy As String
 
-            ' FileGet in Binary mode reads as many characters as dummy already holds, so these 211
-            ' spaces set the width of the window searched for the count placeholder.
-            dummy = New String(" "c, 211)
+            ' FileGet in Binary mode reads as many characters as dummy already holds, so dummy is
+            ' sized to the whole file and the window searched for the count placeholder covers it.
+            dummy = New String(" "c, CInt(FileLen(GlobalConsts.cFileName_tmp)))
             FileOpen(f_num, GlobalConsts.cFileName_tmp, OpenMode.Binary)
-            ' Reads from byte 256 onward, so the "NumberOfreadings" header line must start at or
-            ' after byte 256 and end within the next 211 bytes. Adding, removing or lengthening
-            ' header lines above it moves it and can make the search below fail.
-            FileGet(f_num, dummy, 256, False)
-            j = dummy.IndexOf(csNumberOfreadings)
+            ' Reads from byte 1 onward, so the "NumberOfreadings" header line is found wherever
+            ' the header lines above it leave it.
+            FileGet(f_num, dummy, 1, False)
+            j = dummy.IndexOf(csNumberOfreadings & ", ")
             If j >= 0 Then
-                ' Offsets from IndexOf are relative to the window, so adding 256 turns them back
+                ' Offsets from IndexOf are relative to the window, so adding 1 turns them back
                 ' into a file position. The count overwrites the spaces that follow
                 ' "NumberOfreadings, ".
-                nLineStart = dummy.IndexOf("NumberOfreadings, ") + "NumberOfreadings, ".Length + 256
+                nLineStart = j + "NumberOfreadings, ".Length + 1
                 FilePut(f_num, NumberOf_Wgt.ToString, nLineStart, False)
             Else
                 'err
@@ -206,6 +205,7 @@ Partial Public Class A2d_Weight
 
             Catch ex As Exception
                 ret = 3
+                Print_Log_A2D_Wgt("Main loop ex.msg = " & ex.Message)
             End Try
 
         Catch ex As Exception
@@ -284,12 +284,12 @@ Partial Public Class A2d_Weight
                 GetNumberOfstrings = 0
                 Exit Function
             End If
-            j = 1
+            j = 0
             nLinePos = 0
             While (nLinePos >= 0)
 
-                ' The search starts at index 1, so a separator at position 0 is never counted. For
-                ' example "12\r34\r" gives 2, but "\r12" gives 0.
+                ' The search starts at index 0, so a separator at position 0 is counted. For
+                ' example "12\r34\r" gives 2, and "\r12" gives 1.
                 nLinePos = src.IndexOf(str, j)
                 If nLinePos = -1 Then
                     Exit While
@@ -445,7 +445,6 @@ LoadConfigFile:
         End If
 
 
-LoadConfigFile:
         Try
             iSave_Counter = iSave_Counter + 1
 
@@ -470,8 +469,6 @@ LoadConfigFile:
         Catch ex As Exception
             MessageBox.Show(Err.Description.ToString(), "Error during reading Config file: " & LWM_Config_txt, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
             FileClose(filenum)
-            SaveConfigDefault()
-            GoTo LoadConfigFile
         End Try
     End Sub
 
