@@ -109,7 +109,7 @@ Public Class FrmDataLoggerParameters
         ' Graph max may equal log max, because "<" allows equality. The value reaches
         ' Master_M_Form only if both checks pass.
         If (TxtMax_Less_txtMin(LbLMinWgt.Text, TxtGraphMinWgt, "<=", Me.LbLMaxWgt.Text, TxtGraphMaxWgt)) Then
-            If (TxtMax_Less_txtMin(LbLLogMax.Text, txtLogMax, "<", Me.LbLMaxWgt.Text, TxtGraphMaxWgt)) Then
+            If RB_Log_ALL.Checked OrElse (TxtMax_Less_txtMin(LbLLogMax.Text, txtLogMax, "<", Me.LbLMaxWgt.Text, TxtGraphMaxWgt)) Then
                 Master_M_Form.TxtGraphMaxWgt_Text = TxtGraphMaxWgt.Text
             Else
                 ' Disables the graph min box, which is not part of the failing pair. After the
@@ -189,7 +189,7 @@ Public Class FrmDataLoggerParameters
         Call Valid_Test(sender, CSng(Master_M_Form.TxtGraphMinWgt_Text_Min), CSng(Master_M_Form.TxtGraphMinWgt_Text_Max), "0.000")
         If (TxtMax_Less_txtMin(LbLMinWgt.Text, TxtGraphMinWgt, "<=", Me.LbLMaxWgt.Text, TxtGraphMaxWgt)) Then
             ' The log min may equal the graph min but may not be below it.
-            If (TxtMax_Less_txtMin(LbLMinWgt.Text, TxtGraphMinWgt, "<", Me.LbLLogMin.Text, txtLogMin)) Then
+            If RB_Log_ALL.Checked OrElse (TxtMax_Less_txtMin(LbLMinWgt.Text, TxtGraphMinWgt, "<", Me.LbLLogMin.Text, txtLogMin)) Then
                 Master_M_Form.TxtGraphMinWgt_Text = TxtGraphMinWgt.Text
             Else
                 TxtGraphMaxWgt.Enabled = False
@@ -463,7 +463,9 @@ Public Class FrmDataLoggerParameters
                 Master_M_Form.FlagDataLoggerParameters_Closing = False
                 e.Cancel = Master_M_Form.FlagDataLoggerParameters_Closing
             Else
-                If mSender.Enabled Then
+                If mSender Is Nothing Then
+                    SomeDataLoggerParam_incorrect = True
+                ElseIf mSender.Enabled Then
                     mSender.Focus()
                     SomeDataLoggerParam_incorrect = True
                 Else
