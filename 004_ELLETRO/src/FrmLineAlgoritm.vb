@@ -50,7 +50,7 @@ Public Class FrmLineAlgoritm
         Try
             ' For example, max 90 and threshold 29.7 give fDY 0.603.
             fDY = (fFastModeWgt_Max - fFastModeWgt_Threshold) / 100
-            For i = 1 To 100
+            For i = 0 To 100
                 fWgt_Sum(i) = 0.0
                 fWgt_N(i) = 0.0
             Next
