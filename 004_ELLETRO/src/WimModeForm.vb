@@ -79,9 +79,14 @@ Public Class WimModeForm
 
         ' True when the text is within 0.0001 of the stored previous value. Both flags true plus a
         ' numeric weight means the timing is unchanged, so recalculation is skipped.
+        If Not GlobalConsts.IsNumeric2(txtTimeUpSec.Text) Or Not GlobalConsts.IsNumeric2(txtTimeDownSec.Text) Then
+            LbLWgt.ForeColor = Color.Black
+            Exit Sub
+        End If
         bOIChanged = Math.Abs(CSng(txtTimeUpSec.Text) - fTimeUpSecPrev) < cfVicinityOfZero
         bIOChanged = Math.Abs(CSng(txtTimeDownSec.Text) - fTimeDownSecPrev) < cfVicinityOfZero
         If (bOIChanged And bIOChanged) And GlobalConsts.IsNumeric2(LbLWgt.Text()) Then
+            LbLWgt.ForeColor = Color.Black
             Dim sErrMsg As String = "'" + GrTimeUp_sec.Text + "'"
             sErrMsg += " and '" + GrTimeDown_sec.Text
             sErrMsg += "’ not changed – no recalculation required,"
@@ -159,9 +164,9 @@ Public Class WimModeForm
         iFL = FreeFile()
         Try
             FileOpen(iFL, ContainerTimeParamFile, OpenMode.Output)
-            PrintLine(iFL, csUpTime + "0.3")
+            PrintLine(iFL, csUpTime + "0.03")
 
-            PrintLine(iFL, csDownTime + "0.04")
+            PrintLine(iFL, csDownTime + "0.4")
 
             FileClose(iFL)
         Catch ex As Exception
@@ -183,6 +188,8 @@ Public Class WimModeForm
             PrintLine(iFL, csDownTime + txtTimeDownSec.Text)
             FileClose(iFL)
         Catch ex As Exception
+            FileClose(iFL)
+            MessageBox.Show(ex.Message, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 #End Region
@@ -325,12 +332,11 @@ Public Class WimModeForm
     End Sub
 
     Public Sub IsTxBxValid(ByVal sender As TextBox, ByVal fMin As Single, ByVal fMax As Single)
-        Dim iValue As Integer
+        Dim iValue As Single
         Try
             If GlobalConsts.IsNumeric2(sender.Text) Then
-                ' CInt rounds before the range test: "0.03" becomes 0 and passes, "180.4" becomes
-                ' 180 and passes, "180.6" becomes 181 and fails.
-                iValue = CInt(sender.Text)
+                ' The value is range-tested unrounded: "0.03" passes, "180.4" and "-0.4" fail.
+                iValue = CSng(sender.Text)
                 If iValue < fMin Or iValue > fMax Then
                     sender.BackColor = Color.Yellow
                     sender.Focus()
