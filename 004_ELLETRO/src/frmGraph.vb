@@ -238,8 +238,12 @@ Public Class frmGraph
         LbLLast_sampleValue.Visible = True
         LbLLast_sampleUnit.Visible = True
         ' The rate text is rounded to a whole number of seconds, so 0.02 becomes 0 and the
-        ' countdown stays hidden. Non-numeric text throws here.
-        iWgtSample_sec = CSng(Master_M_Form.TxtSamplingRate_sec_Text)
+        ' countdown stays hidden. Non-numeric text falls back to 0.02, as above.
+        If IsNumeric2(Master_M_Form.TxtSamplingRate_sec_Text) Then
+            iWgtSample_sec = CSng(Master_M_Form.TxtSamplingRate_sec_Text)
+        Else
+            iWgtSample_sec = CSng(0.02)
+        End If
         ' The countdown is shown only for sampling periods of 10 s or more.
         If iWgtSample_sec >= ciShowNextSample_sec Then
             LbLNextSample.Text = "Next sample in "
@@ -400,7 +404,7 @@ Public Class frmGraph
 
         FixedNumberOfMarks = 20.0
         Wx = pctXscale.Width
-        If Wx < 120 Then Exit Sub
+        If Wx < 120 Then MyPen.Dispose() : MyBrush.Dispose() : Exit Sub
         ' One mark per 100 px plus one. A width of 630 gives CInt(6.3) + 1 = 7 marks, 90 px apart,
         ' with labels 1 to 6. Widths below 120 draw nothing and leave XscaleMax as it was.
         FixedNumberOfMarks = 1 + CInt(Wx / 100)
@@ -431,6 +435,8 @@ Public Class frmGraph
         Next
         ' The scope grid follows the x-scale marks and replaces the step set in InitRTGraph.
         OscGraph.GridStepX = yf
+        MyPen.Dispose()
+        MyBrush.Dispose()
     End Sub
     Private Sub tmrGraph_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrGraph.Tick
         ' Closing clears this flag, so ticks that still arrive after closing do nothing.
@@ -659,6 +665,7 @@ sort:
     Private Sub pctYscale_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pctYscale.Paint
         Dim formGraphics As Graphics
         formGraphics = pctGraph.CreateGraphics
+        formGraphics.Dispose()
         Dim g As Graphics = e.Graphics
         Dim yvalueX As String
         Dim MyFont As Font = pctYscale.Font
@@ -678,7 +685,13 @@ sort:
         OscGraph.GridStepY = 0.145 * Hy
         yf = Hy / (FixedNumberOfMarks)
         Dim txtMn, txtMx, Wx, Wx2, vY2 As Single
-        ' CSng throws if a range box holds non-numeric text.
+        ' If a range box holds non-numeric text, no marks are drawn.
+        If Not (IsNumeric2(txtMinRange.Text) And IsNumeric2(txtMaxRange.Text)) Then
+            MyPen.Dispose()
+            MyPen2.Dispose()
+            MyBrush.Dispose()
+            Exit Sub
+        End If
         txtMn = CSng(txtMinRange.Text)
         txtMx = CSng(txtMaxRange.Text)
         vX = txtMx - txtMn
@@ -707,6 +720,9 @@ sort:
             vY2 = vY
             g.DrawLine(MyPen, Wx2, vY, Wx, vY2)
         Next
+        MyPen.Dispose()
+        MyPen2.Dispose()
+        MyBrush.Dispose()
 
     End Sub
 
