@@ -112,13 +112,14 @@ Public Class FrmRS485Address
             If IsNumeric2(sItem) Then
                 iAddr = CInt(sItem)
 
-                ' The last address parsed becomes the one accessed first.
-                GlobalConsts.iFirstRS485Address = iAddr
-                ' The address must lie in 1 to giMaximalAddress, or the list and grid indexes
-                ' fail.
-                Me.ChkLstbxRS485Address.SetItemChecked(iAddr - 1, True)
-                chkAddressList(iAddr).BackColor = ColChecked_And_Detected
-                LstbxRS485AddressAuto.Items.Add(iAddr)
+                ' Addresses outside 1 to giMaximalAddress have no list item or grid button and
+                ' are skipped. The last address kept becomes the one accessed first.
+                If iAddr >= 1 And iAddr <= Me.ChkLstbxRS485Address.Items.Count Then
+                    GlobalConsts.iFirstRS485Address = iAddr
+                    Me.ChkLstbxRS485Address.SetItemChecked(iAddr - 1, True)
+                    chkAddressList(iAddr).BackColor = ColChecked_And_Detected
+                    LstbxRS485AddressAuto.Items.Add(iAddr)
+                End If
             Else
                 GlobalConsts.DoStop()
             End If

@@ -122,13 +122,18 @@ Public Class FrmRS485Address
             s = s.Substring(i2 + 1)
             If IsNumeric2(sn) = True Then
                 i = CType(sn, Integer)
-                If MaxV < i Then MaxV = i
-                iFirstRS485Address = i
-                ' The address is used as a list index and an array index, so it must lie between 1
-                ' and the list length.
-                ChkLstbxRS485Address.SetItemChecked(i - 1, True)
-                chkAddressList(i).BackColor = ColChecked_And_Detected
-                LstbxRS485AddressAuto.Items.Add(i)
+                If i >= 1 And i <= 64 Then
+                    Do While ChkLstbxRS485Address.Items.Count < i
+                        ChkLstbxRS485Address.Items.Add(ChkLstbxRS485Address.Items.Count + 1)
+                    Loop
+                    If MaxV < i Then MaxV = i
+                    iFirstRS485Address = i
+                    ' The address is used as a list index and an array index, so it must lie between 1
+                    ' and the list length.
+                    ChkLstbxRS485Address.SetItemChecked(i - 1, True)
+                    chkAddressList(i).BackColor = ColChecked_And_Detected
+                    LstbxRS485AddressAuto.Items.Add(i)
+                End If
             Else
                 ' A non-numeric entry calls DoStop, but the loop goes on with the next entry.
                 DoStop()
@@ -185,6 +190,7 @@ Public Class FrmRS485Address
         Dim i As Integer
         Dim s As String
         i = LstbxRS485AddressAuto.SelectedIndex
+        If i < 0 Then Exit Sub
         iFirstRS485Address = CType(LstbxRS485AddressAuto.Items(i).ToString(), Integer)
         sFirstRS485Address = iFirstRS485Address.ToString
         iPrev_RS485Address = iFirstRS485Address
@@ -215,6 +221,7 @@ Public Class FrmRS485Address
         ' Centres the 8 columns in the space left of the legend; with a width of 686, a legend of
         ' 188 and cells of 42: 0.5 * (686 - 188 - 336) = 81.
         X0 = 0.5 * (Me.Width - GrLegend.Width - 8 * DeltaX)
+        Me.SuspendLayout()
         For j = 1 To 8
 
             For Colm = 1 To 8
@@ -235,7 +242,6 @@ Public Class FrmRS485Address
                 chkAddressList(i).Text = CType(i, String)
                 chkAddressList(i).Enabled = False
                 chkAddressList(i).Visible = True
-                Me.SuspendLayout()
                 chkAddressList(i).Refresh()
                 Me.Controls.Add(chkAddressList(i))
                 ' All 64 buttons share the base handlers; the sender's Text is parsed as its
@@ -246,6 +252,7 @@ Public Class FrmRS485Address
             Next Colm
 
         Next j
+        Me.ResumeLayout()
     End Sub
 
     Sub Do_EnDis_chkAddressList(ByVal FT As Boolean)
@@ -316,7 +323,6 @@ Public Class FrmRS485Address
                 iFirstRS485Address = isn
                 ChkLstbxRS485Address.SetItemChecked(isn - 1, True)
                 Do_Active_Address(chkAddressList(isn))
-                TotalAddressNumber += 1
                 If curColor.Equals(CurrSender.backColor) Then
                 Else
                     TotalAddressNumber += 1
