@@ -447,9 +447,9 @@ Namespace LCIC_WIM_PARAM
                         DoStop()
                     End If
 
-                    ' Six decimals in the current culture, for example 2.5 gives "2.500000". A
-                    ' comma culture sends a comma.
-                    sValue = fValue.ToString("0.000000")
+                    ' Six decimals with a "." as the decimal point, for example 2.5 gives
+                    ' "2.500000", whatever the current culture.
+                    sValue = fValue.ToString("0.000000", System.Globalization.CultureInfo.InvariantCulture)
 
                     sAcR = sValue + vbCr
 
@@ -786,6 +786,7 @@ Namespace LCIC_WIM_PARAM
                                 Continue While
                             End If
                             MessageBox.Show("LastCRcounter " + LastCRcounter.ToString, "", MessageBoxButtons.OK)
+                            Exit While
                         End If
 
                         Dim srSub As String
