@@ -71,7 +71,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         Else
             Driver_TYPE = "COM"
         End If
-        ' GetLCIC_Driver_Type returns "COM" or "NONE", or nothing if it throws. Anything other
+        ' GetLCIC_Driver_Type returns "COM", "USB" or "NONE", or nothing if it throws. Anything other
         ' than "USB" or "COM" lands in Case Else.
         Select Case Driver_TYPE
             Case "USB"
@@ -285,6 +285,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
             For I = 1 To 255
                 Win98_Path = Win98_Path & "0"
             Next
+            iSize = Win98_Path.Length
             Call GetWindowsDirectory(Win98_Path, iSize)
             ' Cuts the buffer at the first null character. If no null is found, Substring throws
             ' and the Catch below handles it.
@@ -294,12 +295,16 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
 
             SYS_file_COM = Win98_Path & "\System32\Drivers\FTSER2K.SYS"
             SYS_file_USB = Win98_Path & "\System32\Drivers\FTD2XX.SYS"
-            ' Only the presence of FTSER2K.SYS selects "COM". Its absence gives "NONE".
+            ' FTSER2K.SYS selects "COM", else FTD2XX.SYS selects "USB", else "NONE".
             If System.IO.File.Exists(SYS_file_COM) Then
                 Detected_Driver = " (detected: VCP (Virtual COM Port) Driver)"
                 Me.Text = Me.Text + Detected_Driver
 
                 GetLCIC_Driver_Type = "COM"
+            ElseIf System.IO.File.Exists(SYS_file_USB) Then
+                Detected_Driver = " (detected: Direct USB Driver)"
+                Me.Text = Me.Text + Detected_Driver
+                GetLCIC_Driver_Type = "USB"
             Else
                 GetLCIC_Driver_Type = "NONE"
             End If
@@ -519,7 +524,7 @@ USB_case:
                             If ReturnValue >= 0 Then
                                 sCard_version = sCard_version.Substring(ReturnValue)
                             Else
-                                Stop
+                                If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
                             End If
                         End If
                         Add_to_LogFile("Is_LCIC_Port sCard_version " & sCard_version)
