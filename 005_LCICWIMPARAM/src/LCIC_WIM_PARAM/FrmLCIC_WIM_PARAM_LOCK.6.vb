@@ -302,11 +302,12 @@ Namespace LCIC_WIM_PARAM
 
         ''' <summary>
         ''' Returns 3 when Card_Response does not contain the mode, 0 when the operator answers No,
-        ''' and 1 once the board acknowledges the exit. Test_1st_Char uses 3 to move on to the next
-        ''' mode.
+        ''' 1 once the board acknowledges the exit, and -1 when it never does. Test_1st_Char uses 3
+        ''' to move on to the next mode.
         ''' </summary>
         Private Function Exit_From_XXX_mode(ByVal Card_Response As String, ByVal XXX_mode As String) As Integer
             Dim iRead As Integer = 0
+            Dim iElapsed As Integer = 0
             Dim iTimeout As Integer
             Dim iSleep As Integer = 800
             Dim iTimeout10 As Integer
@@ -370,8 +371,9 @@ Namespace LCIC_WIM_PARAM
                         Me.Refresh()
                         GlobalConsts.F_SEL_PRT.Refresh()
                         ' "t" is sent once. After that, "x" is resent on every pass until the
-                        ' reply contains "Exit from", "ms=" or the echoed "x" and CR. The loop has
-                        ' no pass limit and ends only on such a reply or an exception.
+                        ' reply contains "Exit from", "ms=" or the echoed "x" and CR. The loop ends
+                        ' on such a reply, on an exception, or with a TimeoutException once about
+                        ' iTimeout milliseconds pass without one.
                         GlobalConsts.m_CommPort.WriteCOM("t")
                         Thread.Sleep(200)
                         Do
@@ -406,6 +408,8 @@ Namespace LCIC_WIM_PARAM
                             Else
                                 Thread.Sleep(iWait)
                             End If
+                            iElapsed += iSleep + iWait
+                            If iElapsed >= iTimeout Then Throw New TimeoutException("No exit acknowledgement from board")
                         Loop
                     Catch ex As Exception
                         ' Any exception in the first loop reopens the port at the current baud
@@ -414,14 +418,15 @@ Namespace LCIC_WIM_PARAM
                         ' it returns 1 directly, skipping the F_SEL_PRT refresh below.
                         GlobalConsts.m_CommPort.Close()
                         GlobalConsts.m_CommPort.Open(m_LCICPort, GlobalConsts.iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+                        iElapsed = 0
                         Do
                             GlobalConsts.m_CommPort.WriteCOM("x")
                             Thread.Sleep(iSleep)
                             Try
                                 iRead = GlobalConsts.m_CommPort.ReadCOM(50)
                             Catch exRead As Exception
-                                ' If the read throws, iRead keeps its value from the previous
-                                ' pass.
+                                ' If the read throws, this pass counts as having read nothing.
+                                iRead = 0
                                 GlobalConsts.DoStop()
                             End Try
                             If iRead > 0 Then
@@ -443,6 +448,13 @@ Namespace LCIC_WIM_PARAM
                                     ProgressBar1.Value += 10
                                 End If
                                 Thread.Sleep(iWait)
+                            End If
+                            iElapsed += iSleep + iWait
+                            If iElapsed >= iTimeout Then
+                                lblErrMessage.Text = ""
+                                lblErrMessage.Visible = False
+                                ProgressBar1.Visible = False
+                                Return -1
                             End If
                         Loop
                     End Try
