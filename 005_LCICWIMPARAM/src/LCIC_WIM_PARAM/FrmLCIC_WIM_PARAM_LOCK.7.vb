@@ -382,7 +382,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
                 Data_are_changed_Flag = True
             End If
         Next
-        Are_data_changed = True
+        Are_data_changed = Data_are_changed_Flag
     End Function
 
     Private Sub Create_Coll()
