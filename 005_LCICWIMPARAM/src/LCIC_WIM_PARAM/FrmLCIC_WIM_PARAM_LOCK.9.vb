@@ -362,7 +362,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         Dim i As Integer
         Dim sTemp_Char As String
         isCAW_version_Active = sValid_Version.IndexOf("CAW-mode")
-        sBoard_Card_Version = sValid_Version.Substring(0, isCAW_version_Active + 8)
+        sBoard_Card_Version = sValid_Version.Substring(0, Math.Min(isCAW_version_Active + 8, sValid_Version.Length))
         If isCAW_version_Active >= 0 Then
             sBoard_Card_Version = sValid_Version.Substring(0, isCAW_version_Active + 8)    ' Valid ver
             Exit Sub
@@ -376,7 +376,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         If isCommon_Card_version_Active >= 0 Then
             ' The name shown to the user is the text up to the first NUL found at positions 12 to
             ' 20.
-            For i = 12 To 20
+            For i = 12 To Math.Min(20, sValid_Version.Length - 1)
                 sTemp_Char = sValid_Version.Substring(i, 1)
                 If Asc(sTemp_Char) = 0 Then
                     sBoard_Card_Version = sValid_Version.Substring(0, i)
@@ -523,7 +523,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
             End If
             LastPath = openFileDialog1.FileName
             iDotPos = LastPath.LastIndexOf(".")
-            If iDotPos < 0 Then LastPath = LastPath & ".txt"                                         ' Ads ".txt" extention to File Name if File Name has not ".txt"
+            If iDotPos <= LastPath.LastIndexOf("\") Then LastPath = LastPath & ".txt"                ' Ads ".txt" extention to File Name if File Name has not ".txt"
             If Not System.IO.File.Exists(LastPath) Then Exit While
             MsgReturn_YES_Or_No = MsgBox(LastPath & " already exists." & vbCr & vbCr & "Do you want replace it?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, openFileDialog1.Title)
             If MsgReturn_YES_Or_No = MsgBoxResult.Yes Then Exit While
