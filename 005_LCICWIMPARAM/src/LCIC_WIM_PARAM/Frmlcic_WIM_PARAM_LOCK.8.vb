@@ -315,7 +315,7 @@ NewAddress2:
 
         ' The expected reply is "#", the address and CR; address 5 gives "#5" & CR, three
         ' characters. Results: 0 matched, 1 short or different, 2 longer than expected, 3
-        ' exception.
+        ' no answer or exception.
         sExpected_n_answer = "#" & Rs485adr & vbCr
         ExpectedNumberOfCharacters = sExpected_n_answer.Length
 
@@ -349,6 +349,8 @@ RepeatCommand_n_:
                     Command_n_ = 1
                 End If '    sResponseND = Command_n_Response
                 Exit Function   '     sResponse.CharsNextToLast = '>'
+            Else
+                Command_n_ = 3
             End If  '    sResponse.Data <> ""
         Catch ex As Exception
             '   If ReadError or other:
@@ -993,8 +995,8 @@ WReply:
                         GoTo WReply
                     End If
                 End If
-                ' When the board echoes the register part exactly, that echo replaces W0, so the
-                ' parse below starts right after it.
+                ' When the board echoes the register part exactly, that echo replaces W0; the
+                ' parse below always starts right after the register part.
                 If sResponse = sWrite2 Then
                     W0 = sResponse
                 Else
@@ -1013,7 +1015,7 @@ WReply:
             Else
 
             End If  'b
-            sResponse = W0 & vbCr & sResponse
+            sResponse = sWrite2 & vbCr & sResponse
             sResponseND = sResponse
             Z = sResponse.Length
             T = sWrite2.Length
