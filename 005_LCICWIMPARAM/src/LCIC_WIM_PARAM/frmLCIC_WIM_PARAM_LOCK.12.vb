@@ -31,7 +31,8 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
 
         Dim i As Integer
         Dim chk As CheckState
-        Dim idx_disable_address, n As Integer
+        Dim idx_disable_address As Integer = -1
+        Dim n As Integer
 
         ' Item i stands for bus address i + 1. Only checked addresses get an item, so MenuItem64
         ' entries may be Nothing.
