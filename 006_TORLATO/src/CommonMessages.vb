@@ -88,7 +88,7 @@ Module CommonMessages
     Public cAreUsureUwant2ExitFromAPP_no_changes As String = "Are you sure you want to exit?"
 
     '111=>
-    Public cAreUsureUwant2ExitFromAPP_Yes_changes As String = PleaseNote & vbCr & "You didn't save the changes that you made," & vbCr & "and they are going to be lost."
+    Public cAreUsureUwant2ExitFromAPP_Yes_changes As String = "Please note:" & vbCr & "You didn't save the changes that you made," & vbCr & "and they are going to be lost."
 
     '123=>
     Public sE_SquareError As String = "E-Square Error. Application will terminate."
@@ -453,14 +453,15 @@ Module CommonMessages
                 FileClose(iFFL)
             Else
                 App_To_ErrorLogFile("Read_1_StringVariable()(52)" & ex.Message, 1)
+                Return ""
             End If
 
         End Try
 
         TipPrevString = CurLine
         ' Every format error above returns early without touching RefVal, so the caller's English
-        ' default stays in place. This point is reached on success, and also after error 52 or an
-        ' unlisted exception; in those two cases vStr is still "" and RefVal is cleared.
+        ' default stays in place, as it does after an unlisted exception. This point is reached on
+        ' success, and also after error 52; then vStr is still "" and RefVal is cleared.
         RefVal = vStr
         Return vStr
 
@@ -688,6 +689,7 @@ Module CommonMessages
             S = sRead
             Return S
         Catch ex As Exception
+            FileClose(iFFL)
             App_To_ErrorLogFile("GetStartLang()(1)" & ex.Message, 1)
             S = "" : Return S
         End Try
@@ -829,7 +831,7 @@ Module CommonMessages
         Read_1Ref_StringVariable(iFFL, st0, "AreUsure2ExtYes1")
         Read_1Ref_StringVariable(iFFL, st1, "AreUsure2ExtYes2")
         ' Uses PleaseNote as it stands now. Its translation is read only near the end of this
-        ' method.
+        ' method, where the message is built again.
         CommonMessages.cAreUsureUwant2ExitFromAPP_Yes_changes = PleaseNote & vbCrLf
         CommonMessages.cAreUsureUwant2ExitFromAPP_Yes_changes &= st0 & vbCrLf
         CommonMessages.cAreUsureUwant2ExitFromAPP_Yes_changes &= st1
@@ -1034,6 +1036,7 @@ Module CommonMessages
         Read_1Ref_StringVariable(iFFL, sPortExstNtRespnds10, "sPortExstNtRespnds10")
 
         Read_1Ref_StringVariable(iFFL, PleaseNote, "PleaseNote")
+        CommonMessages.cAreUsureUwant2ExitFromAPP_Yes_changes = PleaseNote & vbCrLf & st0 & vbCrLf & st1
         '
 
         Read_1Ref_StringVariable(iFFL, RS485BoardsScanning, "RS485BoardsScanning")
