@@ -165,6 +165,7 @@ Public Class FrmRS485Address
         Dim iItem As Integer
 
         iItem = Me.LstbxRS485AddressAuto.SelectedIndex
+        If iItem < 0 Then Exit Sub
         iFirstRS485Address = CInt(Me.LstbxRS485AddressAuto.Items.Item(iItem).ToString)
         sFirstRS485Address = iFirstRS485Address.ToString
         iPrev_RS485Address = iFirstRS485Address
@@ -232,6 +233,7 @@ Public Class FrmRS485Address
                 chkAddressList(ItemNo).Refresh()
 
                 Me.Controls.Add(chkAddressList(ItemNo))
+                Me.ResumeLayout()
 
                 ' All grid buttons share the template's handlers. They identify the address by
                 ' sEnder.Text.
@@ -300,7 +302,6 @@ Public Class FrmRS485Address
                     Me.ChkLstbxRS485Address.SetItemChecked(isn - 1, True)
 
                     Do_Active_Address(Me.chkAddressList(isn))
-                    TotalAddressNumber += 1
                     If col.Equals(CurrSEnder.backColor) Then
                     Else
                         TotalAddressNumber += 1
@@ -471,6 +472,7 @@ Public Class FrmRS485Address
                 Me.txtTotal_NumberOfBoards.Text = Me.txtMaximalAddress.Text
             End If
         Catch ex As Exception
+            If FNo > 0 Then FileClose(FNo)
             Me.txtMaximalAddress.Text = 64
             Me.txtTotal_NumberOfBoards.Text = Me.txtMaximalAddress.Text
         End Try
