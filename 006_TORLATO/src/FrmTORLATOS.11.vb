@@ -68,6 +68,7 @@ Partial Public Class FrmTORLATOS
         Dim iNew As Integer
         Dim iOld As Integer
         Dim iSaved_Timeout As Integer
+        Dim iSaved_WIMStartByReSet_BRD As Integer
 
         If All_or_new = 1 Then
             iSaved_Timeout = i_Wim_Timeout
@@ -75,6 +76,7 @@ Partial Public Class FrmTORLATOS
             iSaved_CATCH_W_StartByReSet = txt_CATCH_W_StartByReSet
             iSaved_Fill_W_StartByReSet = txt_Fill_W_StartByReSet
             iSaved_Param40 = i_WIM_PARAM40_D
+            iSaved_WIMStartByReSet_BRD = i_WIMStartByReSet_BRD
             ' -1 never equals the 0 or 1 built from a checkbox, so with All_or_new = 1 every
             ' start-by-reset compare below sees a change and the value is written to the card. The
             ' real values are kept in the iSaved_ locals and put back afterwards.
@@ -83,6 +85,7 @@ Partial Public Class FrmTORLATOS
             txt_CATCH_W_StartByReSet = -1
             txt_Fill_W_StartByReSet = -1
             i_WIM_PARAM40_D = -1
+            i_WIMStartByReSet_BRD = -1
         End If
 
         If_fParam_is_New_Then_Save_to_Board(txtWim_Timeout, i_Wim_Timeout, "W1041" & vbCr)
@@ -167,6 +170,7 @@ Partial Public Class FrmTORLATOS
             txt_CATCH_W_StartByReSet = iSaved_CATCH_W_StartByReSet
             txt_Fill_W_StartByReSet = iSaved_Fill_W_StartByReSet
             i_WIM_PARAM40_D = iSaved_Param40
+            i_WIMStartByReSet_BRD = iSaved_WIMStartByReSet_BRD
         End If
         ' The read that follows refreshes the cached values and the controls from the card. The
         ' next save then compares against what the board now holds, not against the values
