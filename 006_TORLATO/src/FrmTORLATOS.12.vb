@@ -218,8 +218,7 @@ Partial Public Class FrmTORLATOS
                     ' "Cow" anywhere in the reply aborts this read.
                     Threading.Thread.Sleep(100)
                     Application.DoEvents()
-                    iE = sResponse.IndexOf("Cow")
-                    If iE >= 0 Then
+                    If sResponse.IndexOf("Cow") >= 0 Then
                         MessageBox.Show("Card is buzy in Cow-mode", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         Return
                     End If
@@ -521,8 +520,8 @@ ExitSub:
         '                          1 Start By Reset
         ' 1032  withPC = 1;
         If ChkmodeStartsByReSet.CheckState = CheckState.Checked Then iCode = 1 Else iCode = 0
-        ' iWithPC is still 0 here, so 1002 is written only when the box is checked.
-        If iCode <> iWithPC Then
+        ' 1002 is written only when the box differs from the board's value.
+        If iCode <> txt_CowStartByReSet Then
             Write_LCIC_WIM(cW_CowmodeStartsByReSet & iCode.ToString("0") & Chr(13), LBLWork, "0", str_tmp4)
             ' Waits 200 ms after a mode write before the next command.
             Threading.Thread.Sleep(200)
