@@ -461,6 +461,9 @@ Partial Public Class FrmTORLATOS
                 End If
             End If
         Catch ex
+            txtBox.BackColor = Color.Yellow
+            lblErrMessage.Text = ex.Message
+            lblErrMessage.Visible = True
         End Try
 
     End Sub
