@@ -62,6 +62,7 @@ Partial Public Class FrmTORLATOS
         Dim iTimerCowTimeOut As Integer = 200
         Dim iCowTimeOut As Integer = 1500
         Dim iTimeoutShort As Integer = 150
+        Dim iWaited As Integer = 0
 
         Dim XXX_mode_Short As String, Buf As String
         XXX_mode_Short = XXX_mode.Substring(0, 7)
@@ -124,7 +125,7 @@ Partial Public Class FrmTORLATOS
                     ' "t" goes out once, then "x" is repeated until the card answers.
                     m_CommPort.WriteCOM("t")
                     Thread.Sleep(200)
-                    While True
+                    While iWaited < iCowTimeOut
                         m_CommPort.WriteCOM("x")
                         If A2D_WGT_Flag Then
                             lblErrMessage.Text = csRS485Please_Wait0
@@ -137,6 +138,7 @@ Partial Public Class FrmTORLATOS
                             Me.Refresh()
                         End If
                         Thread.Sleep(iWaitTime)
+                        iWaited += iWaitTime + 150 + iTimerCowTimeOut
                         bytesRead = m_CommPort.ReadCOM(50)
                         Thread.Sleep(150)
                         If bytesRead > 0 Then
@@ -163,9 +165,11 @@ Partial Public Class FrmTORLATOS
                     ' "ms=" ends the loop.
                     m_CommPort.Close()
                     m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
-                    While True
+                    iWaited = 0
+                    While iWaited < iCowTimeOut
                         m_CommPort.WriteCOM("x")
                         Thread.Sleep(iWaitTime)
+                        iWaited += iWaitTime + iTimerCowTimeOut
                         Try
                             bytesRead = m_CommPort.ReadCOM(50)
                         Catch exTimeout As Exception
@@ -440,14 +444,14 @@ Partial Public Class FrmTORLATOS
     Private Sub RB_Starts_by_PC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RB_Starts_by_PC.Click
         If Activated_form_Flag = False Then Exit Sub
         ' A click on the button that is already active changes nothing.
-        If PrevRadioButtonIndex = 0 Then Exit Sub
+        If CurrRadioButtonIndex = 0 Then Exit Sub
         CurrRadioButtonIndex = GetRadioButtonActiveIndex()
 
     End Sub
 
     Private Sub RB_Starts_Ends_by_input1_on_input2_on_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RB_Starts_Ends_by_input1_on_input2_on.Click
         If Activated_form_Flag = False Then Exit Sub
-        If PrevRadioButtonIndex = 3 Then Exit Sub
+        If CurrRadioButtonIndex = 3 Then Exit Sub
         CurrRadioButtonIndex = GetRadioButtonActiveIndex()
 
 
@@ -455,7 +459,7 @@ Partial Public Class FrmTORLATOS
 
     Private Sub RB_Starts_Ends_by_input1_on_off_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RB_Starts_Ends_by_input1_on_off.Click
         If Activated_form_Flag = False Then Exit Sub
-        If PrevRadioButtonIndex = 1 Then Exit Sub
+        If CurrRadioButtonIndex = 1 Then Exit Sub
         CurrRadioButtonIndex = GetRadioButtonActiveIndex()
 
     End Sub
