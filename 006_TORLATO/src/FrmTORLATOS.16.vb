@@ -237,7 +237,8 @@ Partial Public Class FrmTORLATOS
             Catch ThisExcept
                 ' Exceptions from the shortcut handlers stop here and do not leave the key
                 ' handler.
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
+                VB.MsgBox(ThisExcept.Message)
             End Try
         End If
 
