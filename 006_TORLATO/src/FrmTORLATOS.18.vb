@@ -240,6 +240,11 @@ Partial Public Class FrmTORLATOS
 
 
         Catch ex As Exception
+            lblErrMessage.Text = CommonMessages.csInvalid_Data
+            lblErrMessage.Visible = True
+            ErrorHiControl = txtHiContr
+            ErrorLoControl = txtLoContr
+            Return False
         End Try
         'Allow exit if trapped in error
     End Function
@@ -275,6 +280,11 @@ Partial Public Class FrmTORLATOS
 
 
         Catch ex As Exception
+            lblErrMessage.Text = CommonMessages.csInvalid_Data
+            lblErrMessage.Visible = True
+            ErrorHiControl = txtHiContr_x_1000
+            ErrorLoControl = txtLoContr
+            Return False
         End Try
         'Allow exit if trapped in error
     End Function
@@ -625,7 +635,7 @@ Partial Public Class FrmTORLATOS
         Else
             If New_baudRate_Flag Then
                 e.Cancel = True
-                Debugger.Break()
+                If Debugger.IsAttached Then Debugger.Break()
                 Exit Sub
             End If
 
