@@ -64,7 +64,7 @@ Partial Public Class FrmTORLATOS : Inherits Form
             Try
                 Delay(3)
                 Application.DoEvents()
-                ProgressBar1.Value = ii
+                ProgressBar1.Value = Math.Min(ii, ProgressBar1.Maximum)
                 '--------------------------------------------------------------------------------------------'
                 If ii > 30 Then
                     If iFirstRS485Address > 0 Then
@@ -331,13 +331,14 @@ Partial Public Class FrmTORLATOS : Inherits Form
         '-------------------------------------------------------------------
         ': : : : : : : : : : : : : : : : : :
         s = ""
-        ' Builds one character per output in order 1 to 4: "1" for checked, "0" for unchecked.
+        ' One character per output, "1" for checked and "0" for unchecked, returned output 4
+        ' first as the board sends them.
         For ii = 1 To 4
             ':::::::::::::::::::::::::::::::
             If OUTSTR(ii).ImsSwitchOutput.Checked Then s = s & "1" Else s = s & "0"
             ':::::::::::::::::::::::::::::::
         Next
-
+        Return StrReverse(s)
     End Function
     '----------------------------------------------------------------------------------------
 #Region "SaveToBoard_Setpoint_parameters"
@@ -555,6 +556,7 @@ Partial Public Class FrmTORLATOS : Inherits Form
             sNewIndex = "2" OrElse _
             sNewIndex = "3" Then
         Else
+            sNewIndex = "1"
             cbxSetPointIndex.Text = "1"  ' Next index must be in the  range [1 ¸ 3]
         End If
         '   : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : : :
