@@ -653,7 +653,10 @@ Partial Public Class FrmTORLATOS
 
 
         Catch ex As Exception
-            Me.Write_LCIC_WIM("W115" + vbCr + CStr(115200) + vbCr, Me.LBLWork, "0", sMsg)
+            ' An unreadable rate code is shown as 17578, like an unknown code.
+            MenuSR17578.Checked = True
+            MenuSR17578.Enabled = False
+            MessageBox.Show(ex.Message, "Sampling rate", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
         End Try
         Me.Focus()
