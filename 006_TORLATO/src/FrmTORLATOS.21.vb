@@ -408,7 +408,7 @@ Partial Public Class FrmTORLATOS
 
     Public Sub CreateItemsForConMenu()
         Dim ListBoxNumb As Integer
-        Dim imaxAddress As Integer
+        Dim imaxAddress As Integer = -1
         Dim im As Integer
 
 
