@@ -66,7 +66,7 @@ Begining:
             ' A count larger than the received text makes Substring throw. That, like a failed
             ' read, is handled in the Catch as a failed pass.
             ss = ss.Substring(0, iNBRead)
-            Good_baudrate = True
+            Good_baudrate = False
             ' Only a result of 3 moves on to the next mode name. Any other result jumps straight
             ' to the check below.
             Dim exit_status As Integer = Exit_From_XXX_mode(ss, "Catch-mode")
@@ -101,8 +101,8 @@ Exit_if2:
                         AddressScan_OLD = FirstResponse
                         Exit Function
                     Else
-                        ' Good_baudrate was set True before this point on every path, so Do_NewAtt
-                        ' returns False and the third failed pass ends the scan with an empty
+                        ' Good_baudrate is still False here, so after the third failed pass
+                        ' Do_NewAtt tries another baud rate or ends the scan with an empty
                         ' result. The first two failures rerun the whole pass at the same baud
                         ' rate.
                         iAttempt = iAttempt + 1
@@ -262,8 +262,7 @@ repeat:
             ' 5. More bytes than that means more than one board answered.
             If iNBRead > iNBA Then Return 2 ' one board answered for all address
 
-            ' When nothing is read, the function falls out of the Try and returns 0, the same
-            ' value as a confirmed match.
+            ' When nothing is read, the function returns 3, the same value as a failed read.
             If iNBRead > 0 Then
                 Dim ss As String = m_CommPort.InputStreamString
 
@@ -282,6 +281,7 @@ repeat:
                     Return 1
                 End If
             End If
+            Return 3
         Catch ex As Exception
             Return 3
         End Try
