@@ -332,7 +332,7 @@ L_1:
     Me.GrStabilization.Controls.Add(Me.TxtStabilizationTime)
     Me.GrStabilization.Controls.Add(Me.LBLUnitStabilizationTime)
     Me.GrStabilization.Controls.Add(Me.LBLStabilizationTime)
-    Me.GrStabilization.Controls.Add(Me.TxtStabilizationTime)
+    Me.GrStabilization.Controls.Add(Me.txtStableDeltaWeight)
     Me.GrStabilization.Controls.Add(Me.LBLUnitStableDeltaWeight)
     Me.GrStabilization.Controls.Add(Me.LBLStableDeltaWeight)
     Me.GrStabilization.Location = New System.Drawing.Point(5, 20)
