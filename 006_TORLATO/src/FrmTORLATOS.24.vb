@@ -327,7 +327,8 @@ Try_1_more_time:
         Try
             Read_FILL_OUTPUT4_Parameters()
         Catch ex As Exception
-            Debugger.Break()
+            Add_to_LogFile("Func: Create_Output4_Form(); ex.msg: " & ex.Message)
+            MessageBox.Show("Output4 parameters could not be read from the board." & vbLf & vbCr & ex.Message, cAttention, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         Do_ToolTips_for_Output4()
         Dim sFlashesIfScaleIsEmpty_X_ms As String = "(Takes effect only when Auto Zero / Activate is NOT checked)"
