@@ -836,6 +836,7 @@ Partial Public Class FrmTORLATOS
                         LastCRcounter = LastCRcounter + 1
                         If LastCRcounter > 10 Then
                             MessageBox.Show("LastCRcounter " & CStr(LastCRcounter), "", MessageBoxButtons.OK)
+                            Exit Do
                         Else
                             Delay(10)
                             Continue Do
