@@ -618,8 +618,11 @@ Partial Public Class FrmTORLATOS
         ' failure here goes to the error codes below.
         FileOpen(iFreeFile1, sFull_File_name, OpenMode.Input, OpenAccess.Default)
         Dim Space_Str As String = ""
-        Space_Str = LineInput(iFreeFile1)
-        FileClose(iFreeFile1)
+        Try
+          Space_Str = LineInput(iFreeFile1)
+        Finally
+          FileClose(iFreeFile1)
+        End Try
         Update_PW_Timeout()
         dr = MessageBox.Show("This Library File already exists" + vbCr + _
                              "Do you want to replace it?", cAttention, MessageBoxButtons.YesNo, _
