@@ -246,7 +246,7 @@ Partial Public Class FrmTORLATOS
             s = CInt(frm_SimDotsTable.txtTableSize.Text)
             ' The simulation table allows up to 20 points, against 10 for the correction table.
             If s > 0 And s <= 20 Then
-                iSDT_SIZE = i_CFT_TableSize
+                iSDT_SIZE = i_SDT_TableSize
                 For k = 1 To s
 
                     sCom1 = "W" & CStr(820 + (k - 1)) & vbCr
