@@ -196,7 +196,7 @@ A719_if:
             ' "LCIC-WIM/V3.12" gives "3.12" and 3.12. The reply must be at least 14 characters
             ' long, or Substring throws.
             StrVersion = sCard_version.Substring(10, 4)
-            fCard_version = Convert.ToSingle(StrVersion)
+            fCard_version = Convert.ToSingle(StrVersion, System.Globalization.CultureInfo.InvariantCulture)
         Else
             MessageBox.Show("This application does not support this board." + vbCrLf + "The application will terminate.",
             cAttention, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -411,6 +411,7 @@ L201:       MasterForm_Flag = True
             For i = 1 To Byte.MaxValue
                 Lcic_driver_name_string += "0"
             Next
+            lenbuf = Lcic_driver_name_string.Length
             GetWindowsDirectory(Lcic_driver_name_string, lenbuf)
             ' The Windows directory ends at the first null character. If there is none, IndexOf
             ' gives -1 and Substring throws into the handler below.
@@ -533,17 +534,20 @@ A721_end:
 
     Private Function LCIC_WIM_is_detected() As Boolean
         Dim i As Int32
+        Dim iFoundPort As Int32 = 0
         For i = 0 To RealMaxNumberOfPorts - 1
             If clstPorts.GetItemChecked(i) Then
                 If IsPortAvailable(i + 1) Then
                     If Is_LCIC_Port(i + 1) Then
                         m_IsLCICFound = True
                         m_LCICPort = i + 1
+                        iFoundPort = i + 1
                     Else
                     End If
                 End If
             End If
         Next
+        If iFoundPort > 0 Then m_LCICPort = iFoundPort
 
         ' This flag is never cleared here, so a card found earlier in Init_Ports still counts.
         ' When several ports hold a card, the last one scanned wins.
