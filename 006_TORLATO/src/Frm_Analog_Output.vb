@@ -83,14 +83,15 @@ Public Class Frm_Analog_Output
                 TxtBox_Value = Convert.ToSingle(sender.text)
                 TxtBox_ValueInt = TxtBox_Value
                 ' A valid value equal to the cached board value clears the grey marking and
-                ' disables Save. Any difference greys the box and enables Save.
+                ' leaves Save enabled only while another field still differs. Any difference
+                ' greys the box and enables Save.
                 If TxtBox_Value <> OldValue Then
                     sender.backcolor = Color.LightGray
                     Do_mm_button_Enabled(btnSaveToBoard_AO, True)
                     ProgressBar_max = ProgressBar_max + 10
                 Else
                     sender.backcolor = Color.White
-                    Do_mm_button_Enabled(btnSaveToBoard_AO, False)
+                    Are_data_changed()
                     ProgressBar_max = ProgressBar_max - 10
                 End If
             Else
@@ -132,10 +133,12 @@ Public Class Frm_Analog_Output
 
 
     Private Sub txtMax_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMaxWgt.TextChanged
+        If Activated_form_Flag = False Then Exit Sub
         Max_Weight_Flag = Txt_box_Changed(txtMaxWgt, f_MaxWeight_min, f_MaxWeight_max, f_MaxWeight)
     End Sub
 
     Private Sub txtMin_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMinWgt.TextChanged
+        If Activated_form_Flag = False Then Exit Sub
         Min_Weight_Flag = Txt_box_Changed(txtMinWgt, f_MinWeight_min, f_MinWeight_max, f_MinWeight)
     End Sub
 
@@ -157,8 +160,8 @@ Public Class Frm_Analog_Output
     Public Sub Read_Analog_Output_Parameters()
         Dim Weight As String, Res As String, sResponse As String
         Dim ftemp As Single
-        ' Closing is cancelled while this flag is True. It is cleared only at the end of a read
-        ' that does not throw.
+        ' Closing is cancelled while this flag is True. It is cleared when the read ends,
+        ' whether or not it throws.
         Flag_Before_Read_Board_A_O = True
         Flag_Read_Analog_Output_Parameters = False
         If Flag_PARAM_LOCK_CORRECT_PW Then
@@ -216,6 +219,7 @@ Public Class Frm_Analog_Output
             Catch ex As Exception
                 ' On an exception the method returns before the cached values and
                 ' Flag_Read_Analog_Output_Parameters are updated.
+                Flag_Before_Read_Board_A_O = False
                 Exit Sub
             End Try
         End If
@@ -269,7 +273,7 @@ Public Class Frm_Analog_Output
         Do_Flash_Text(Max_Weight_Flag, Timer_counter, lblErrMessage, "err1", 5)
         Do_Flash_Text(Min_Weight_Flag, Timer_counter, lblErrMessage, "err1", 5)
         Do_Flash_Text(UpdateFreq_Flag, Timer_counter, lblErrMessage, "err1", 5)
-        Do_Flash_Text(Not LbLOk.Visible, Timer_counter, lblErrMessage, "err1", 5)
+        Do_Flash_Text(LbLOk.Visible, Timer_counter, lblErrMessage, "err1", 5)
     End Sub
 
     ''' <summary>
