@@ -107,6 +107,8 @@ Partial Public Class Lib_Settings
                         Return False
                     End If
                 Case Else
+                    GrBoxLibraryParameters.Visible = False
+                    MessageBox.Show(s, Me.Text)
             End Select
         End Try
     End Function
