@@ -130,7 +130,7 @@ Public Class OUTPUT4
         sMsgUndo = Messages.csAreUsureUwant2Exit_XXX.Replace("XXXXX", Messages.sAdvanced)
 
         smessage = CommonMessages.PleaseNote & Chr(13) & Messages.sAreUsure2ExitXXchangedData1 _
-              & Chr(13) & Messages.sAreUsure2ExitXXchangedData1
+              & Chr(13) & Messages.sAreUsure2ExitXXchangedData2
 
         smessage = smessage & Chr(13) & Chr(13) & sMsgUndo
         If Are_data_changed() Then Messages.gsAreUsureUwant2Exit = smessage Else Messages.gsAreUsureUwant2Exit = sMsgUndo
