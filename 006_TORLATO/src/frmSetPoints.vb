@@ -336,16 +336,21 @@ TestOutput:
             Do_mm_button_Enabled(btnSaveToBord, False)
 
             ' Only BackColor is checked. LightGray means edited, Yellow means invalid, and either
-            ' one counts as changed. This holds for combos, switches and the checkbox as well as
-            ' text boxes.
+            ' one counts as changed; a Yellow one keeps saving disabled. This holds for combos,
+            ' switches and the checkbox as well as text boxes.
             For Each ctl As Control In Coll
 
-                If ctl.BackColor.Equals(Color.LightGray) Or _
-                   ctl.BackColor.Equals(Color.Yellow) Then
+                If ctl.BackColor.Equals(Color.Yellow) Then
+
+                    Flag_Txt_box_changed = True
+                    Do_mm_button_Enabled(btnSaveToBord, False)
+                    Exit For
+
+                End If
+                If ctl.BackColor.Equals(Color.LightGray) Then
 
                     Flag_Txt_box_changed = True
                     Do_mm_button_Enabled(btnSaveToBord, True)
-                    Exit For
 
                 End If
                 '07-10-05 (CQ8083)
@@ -657,7 +662,8 @@ TestOutput:
 
         Dim idxIndication As Integer
 
-        ' CInt throws on text that is not numeric.
+        ' Text that is not numeric is treated as outside 1 to 4.
+        If Not IsNumeric(txtWiM_modeIndication.Text) Then Return -2
         idxIndication = CInt(txtWiM_modeIndication.Text)
 
         ' Returns -2 when the value is outside 1 to 4, -3 when general setpoints are disabled, and
