@@ -511,6 +511,7 @@ Public Class frmSimDotsTable
             If iTmp > 0 And iTmp <= 20 Then
                 Me.txtWgt.Visible = True
                 Me.txtTimeMS.Visible = True
+                Me.txtDotNumber.Visible = True
                 bFT = False
                 For i = 1 To 20
                     bFT = i <= iTmp
@@ -539,10 +540,12 @@ Public Class frmSimDotsTable
         Else
         End If
 
-        ' The master form is told the new point count for every size up to 20.
+        ' The master form is told the new point count for every valid size, 0 to 20.
         If iTmp <= 20 Then
-            Master_M_Form.FlagUpdate_simData = True
-            Master_M_Form.NumberOfpoints_simData = iTmp
+            If IsNumeric2(sTmp) And iTmp >= 0 Then
+                Master_M_Form.FlagUpdate_simData = True
+                Master_M_Form.NumberOfpoints_simData = iTmp
+            End If
         Else
             Debugger.Break()
         End If
@@ -721,6 +724,7 @@ Public Class frmSimDotsTable
         Dim Wgt_shift As Single
         Dim iPoints As Integer
         Dim timer3Interval As Single
+        Dim Unit As Integer = 0
 
         iDelta_Time = 0
         Wgt_shift = 0
@@ -777,7 +781,7 @@ Public Class frmSimDotsTable
             sAllData &= "IMS" & vbCrLf
 
             'Write data to a disk file
-            Dim Unit, iTmp As Integer
+            Dim iTmp As Integer
             Unit = FreeFile()
             FileOpen(Unit, SimDotsFileName, OpenMode.Output)   'Open a disk file
             PrintLine(Unit, sTxtHeader)
@@ -803,11 +807,13 @@ Public Class frmSimDotsTable
                     Wg1_wg2 = CSng(txt_ArrSD_Wgt(Tg1_ms2).Text) + Wgt_shift * (tg_out - CSng(txt_ArrSD_TimeMS(Tg1_ms2).Text))
                 Else
                     Tg1_ms2 += 1   'move to next time shift
-                    timer3Interval = CSng(txt_ArrSD_TimeMS(Tg1_ms2 + 1).Text)  ' _time2
                     Wg1_wg2 = CSng(txt_ArrSD_Wgt(Tg1_ms2).Text)
-                    iDelta_Time = timer3Interval - CSng(txt_ArrSD_TimeMS(Tg1_ms2).Text)
-                    Wgt_shift = CSng(txt_ArrSD_Wgt(Tg1_ms2 + 1).Text) - CSng(txt_ArrSD_Wgt(Tg1_ms2).Text)
-                    Wgt_shift = Wgt_shift / iDelta_Time
+                    If Tg1_ms2 < iPoints Then
+                        timer3Interval = CSng(txt_ArrSD_TimeMS(Tg1_ms2 + 1).Text)  ' _time2
+                        iDelta_Time = timer3Interval - CSng(txt_ArrSD_TimeMS(Tg1_ms2).Text)
+                        Wgt_shift = CSng(txt_ArrSD_Wgt(Tg1_ms2 + 1).Text) - CSng(txt_ArrSD_Wgt(Tg1_ms2).Text)
+                        Wgt_shift = Wgt_shift / iDelta_Time
+                    End If
                 End If
                 PrintLine(Unit, CStr(iCnt1) & " " & CStr(Wg1_wg2))
                 ' Keeps the window responsive while writing up to last time + 1 lines. The button
@@ -818,11 +824,13 @@ Public Class frmSimDotsTable
             PrintLine(Unit, sAllData)
 
             FileClose(Unit)   'Close a disk file
+            Unit = 0
 
             Show_SimGraph(SimDotsFileName)
             Me.btnShowGraph.Enabled = True
             Me.btnShowGraph.BackColor = SystemColors.Control
         Catch ex As Exception
+            If Unit > 0 Then FileClose(Unit)
             Debugger.Break()
         End Try
 
@@ -1013,6 +1021,7 @@ Public Class frmSimDotsTable
 
         Catch ex As Exception
             Debugger.Break()
+            MessageBox.Show("Sorry, this file has improper structure.", CommonMessages.cAttention, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
         ' Also reached after a read failure, such as a file with fewer rows than its TableSize.
