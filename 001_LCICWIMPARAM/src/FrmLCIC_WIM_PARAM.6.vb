@@ -687,7 +687,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                 lastDigits = Right_VB7(StartResolution, 1)
                 If lastDigits = "0" Then
 
-                    FinalResolution = Left_VB7(StartResolution, 4)
+                    FinalResolution = Left_VB7(StartResolution, Len(StartResolution) - 1)
                     FinalDecimal = StartDecimal - 1
                 Else
                     lastDigits = ""

@@ -417,7 +417,7 @@ Partial Public Class A2d_Weight
             Else
                 lastDigits = Right_VB7(StartResolution, 1)
                 If lastDigits = "0" Then
-                    FinalResolution = Left_VB7(StartResolution, 4)
+                    FinalResolution = Left_VB7(StartResolution, Len(StartResolution) - 1)
                     FinalDecimal = CByte(StartDecimal - 1)
                 Else
                     lastDigits = ""

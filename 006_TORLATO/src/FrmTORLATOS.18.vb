@@ -577,7 +577,7 @@ Partial Public Class FrmTORLATOS
                 LastDigits = Right_VB7(StartResolution, 1)
                 If LastDigits = "0" Then
                     'x0
-                    FinalResolution = Left_VB7(StartResolution, 4)
+                    FinalResolution = Left_VB7(StartResolution, Len(StartResolution) - 1)
                     FinalDecimal = StartDecimal - 1
                 Else
                     LastDigits = ""
