@@ -38,7 +38,7 @@ Partial Module GlobalConsts
     ''' As 002's WinAPI declares it: the string is an existing buffer, padded to nSize characters,
     ''' that the path is written into.
     ''' </summary>
-    <DllImport("kernel32", EntryPoint:="GetWindowsDirectoryA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByRef nSize As Integer) As Long
+    <DllImport("kernel32", EntryPoint:="GetWindowsDirectoryA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)> Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByVal nSize As Integer) As Integer
     End Function
 
 End Module

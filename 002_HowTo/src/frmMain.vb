@@ -297,6 +297,7 @@ Partial Public Class frmMain
             Next
 
             ' load path to windows directory...
+            path_lenth = system32_Path.Length
             WinAPI.GetWindowsDirectory(system32_Path, path_lenth)
             'trim unnecessary characters
             i = system32_Path.IndexOf(Chr(0))

@@ -379,7 +379,7 @@ Public Module GlobalConsts
 
 #Region " host "
     <DllImport("kernel32", EntryPoint:="GetWindowsDirectoryA", CharSet:=CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)>
-    Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByRef nSize As Integer) As Long
+    Public Function GetWindowsDirectory(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpBuffer As String, ByVal nSize As Integer) As Integer
     End Function
 
     ''' <summary>"WinXP" on Windows XP (5.1); else the system's version text.</summary>

@@ -70,20 +70,19 @@ int ioctl(int fd, unsigned long request, ...)
 
 /*
  * As 002_HowTo/src/WinAPI.vb declares it: GetWindowsDirectoryA(<VBByRefStr> ByRef lpBuffer As
- * String, ByRef nSize As Integer) As Long, so the buffer comes as char *, nSize as a pointer
- * (not read, as the caller never sets it) and the result is 64 bits. Like Windows it writes the
- * folder and a NUL, and returns the length without the NUL; 0 when there is no folder.
+ * String, ByVal nSize As Integer) As Integer, so the buffer comes as char * and its size as an
+ * int. Like Windows it writes the folder and a NUL, and returns the length without the NUL; the
+ * size needed, NUL included, when the buffer is too small; 0 when there is no folder.
  */
-long long GetWindowsDirectoryA(char *buffer, int *size)
+int GetWindowsDirectoryA(char *buffer, int size)
 {
     const char *folder = getenv("LCIC_WINDIR");
     size_t length;
 
-    (void)size;
     if (!folder)
         return 0;
     length = strlen(folder);
-    if (length >= MAX_PATH)
+    if (length >= MAX_PATH || (int)length >= size)
         return length + 1;
     memcpy(buffer, folder, length + 1);
     return length;
