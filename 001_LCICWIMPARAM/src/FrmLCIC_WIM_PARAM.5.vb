@@ -397,6 +397,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
         Dim TimeLimit As Integer
         Dim ReadTimeLimit As Integer
+        Dim iWaited As Integer = 0
         Dim Card_Response_tr As String = XXX_mode.Substring(0, 7)
 
         Dim ss_end As String = "If you click 'No' this application will terminate."
@@ -481,9 +482,9 @@ Partial Public Class FrmLCIC_WIM_PARAM
                     m_CommPort.WriteCOM("t")
                     System.Threading.Thread.Sleep(200)
 
-                    ' Keeps sending "x" until a reply contains "Exit from" or "ms=". The loop has
-                    ' no count limit and leaves only on such a reply or on an exception.
-                    Do
+                    ' Keeps sending "x" until a reply contains "Exit from" or "ms=", or about
+                    ' TimeLimit ms pass, or an exception moves to the loop below.
+                    Do While iWaited < TimeLimit
                         m_CommPort.WriteCOM("x") ' Toggle
                         If A2D_WGT_Flag Then
 
@@ -497,6 +498,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
 
                         End If
                         System.Threading.Thread.Sleep(cTime_Delay)
+                        iWaited += cTime_Delay + 150 + c100ms
 
                         ii = m_CommPort.ReadCOM(ci_MaxItemsLastGraph)
                         System.Threading.Thread.Sleep(150)
@@ -533,9 +535,11 @@ Partial Public Class FrmLCIC_WIM_PARAM
                     ' buffer, and the same "x" exchange is repeated.
                     m_CommPort.Close()
                     m_CommPort.Open(m_LCICPort, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
-                    Do
+                    iWaited = 0
+                    Do While iWaited < TimeLimit
                         m_CommPort.WriteCOM("x") ' Toggle
                         System.Threading.Thread.Sleep(cTime_Delay)
+                        iWaited += cTime_Delay + c100ms
                         Try
                             ii = m_CommPort.ReadCOM(ci_MaxItemsLastGraph)
                         Catch ex As Exception
