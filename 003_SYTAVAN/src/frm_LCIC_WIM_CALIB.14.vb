@@ -522,6 +522,7 @@ Try_Response:
                         GoTo Try_Response
                     Else
                         MessageBox.Show("LastCRcounter " + CStr(id), "", MessageBoxButtons.OK)
+                        Exit Sub
                     End If
                 End If
                 ' The value lies between the character after the echo and the last CR.
