@@ -153,14 +153,13 @@ do_LCIC_Port_USB_case:
                                 If sCard_version.IndexOf("LOCKED") >= 0 Then     '  11-26-2014
                                     Flag_Locked_Forever = True
 
-                                    If GetLockForv >= 0 Then      'v2.44 12-02-2014 v2.41
+                                    If GetLockForv >= 0 And iCounrer < 5 Then      'v2.44 12-02-2014 v2.41
                                         ' Continue Do resends V and parses the reply again. A
-                                        ' reply containing LOCKED keeps being re-read while
-                                        ' Get_LockForever_status returns 0 or more; a negative
-                                        ' status stops in the debugger instead.
+                                        ' reply containing LOCKED is re-read, up to five sends,
+                                        ' while Get_LockForever_status returns 0 or more.
                                         Continue Do
                                     Else
-                                        System.Diagnostics.Debugger.Break()
+                                        If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
                                     End If
                                 End If
 
@@ -247,13 +246,12 @@ do_LCIC_Port_USB_case:
 
 
                     ' Takes the 5 characters at indexes 10 to 14, so the reply must be at least 15
-                    ' characters long. With Option Strict Off the string is converted implicitly;
-                    ' "1.230" gives iCard_version_EX 1230.
+                    ' characters long. "1.230" gives iCard_version_EX 1230.
                     Dim sVer As String = sCard_version.Substring(iPoint + 1, 5)
 
                     If IsNumeric2(sVer) Then
-                        fCard_version = sVer
-                        iCard_version_EX = 1000 * sVer
+                        fCard_version = Convert.ToSingle(sVer, System.Globalization.CultureInfo.InvariantCulture)
+                        iCard_version_EX = 1000 * Convert.ToDouble(sVer, System.Globalization.CultureInfo.InvariantCulture)
                     Else
                         fCard_version = 0.19  '      v2.24
                         iCard_version_EX = 0.19 * 1000      '     ver 2.29
