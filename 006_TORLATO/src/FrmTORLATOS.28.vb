@@ -707,9 +707,13 @@ Partial Public Class FrmTORLATOS
     Private Sub TimerMainLoop_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerMainLoop.Tick
 
         ' The timer is off while Do_mainLoop runs, so a tick cannot start it again before it ends.
-        ' If Do_mainLoop throws, the timer stays off.
+        ' An exception escaping Do_mainLoop is logged and the timer started again.
         TimerMainLoop.Enabled = False
-        Do_mainLoop()
+        Try
+            Do_mainLoop()
+        Catch ex As Exception
+            App_To_ErrorLogFile("Sub: TimerMainLoop_Tick() ex=" & ex.Message, 1)
+        End Try
         TimerMainLoop.Enabled = True
     End Sub
 
