@@ -60,4 +60,21 @@ Public Class DataLoggerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LiveGraph_LogsTemperatureAfterEveryWeight()
+        Dim params As String() = {"Weight_Limits_Text", "Max: 200.0", "Min: -20.0", "SumplingRate_sec: 0.02", "LogMax: 150.0", "LogMin: -10.0", "Range: 3", "Log_Also_Temperature: 1", "TemperatureSampFactor: 1", "GraphHeight4Win7: 240"}
+        Using m As New Monitor("TEMP=24.5", Sub(folder) File.WriteAllLines(Path.Combine(folder, "Data_Logger_Parameters.txt"), params))
+            m.Load(130000)
+            Dim graph As frmGraph = Nothing
+            m.After(4000, Sub()
+                              graph = CType(m.Field("CurGraph"), frmGraph)
+                              graph.Close()
+                          End Sub)
+            m.Form.btnShowRT_Graph.PerformClick()
+            Assert.True(m.PumpUntil(Function() graph IsNot Nothing AndAlso Not CBool(m.Field("GraphFormExistsFlag")), 20000))
+            Dim lines As String() = File.ReadAllLines(Directory.GetFiles(Path.Combine(m.Folder, "DATA-LOGGER"), "DL-*.txt").Single())
+            Assert.True(lines.Count(Function(l) l.EndsWith(" 24.5 T")) > 5)
+        End Using
+    End Sub
+
 End Class

@@ -104,6 +104,7 @@ Public Class ParamFormTests
             Dim lines() As String = File.ReadAllLines(files(0))
             Assert.Equal({"File name: " & Path.GetFileNameWithoutExtension(name), "Board Serial Number: SN-000123", "Board Version: LCIC-WIM_V3.128",
                           "Remarks: before the repair", "15  4.200000e+01", "17  -3.500000e+00", "ENDPARAM"}, lines.Take(7).ToArray())
+            Assert.Equal("Normal", lines.Last())
             Assert.Equal({name}, p.Ui(Function() p.Form.LstBxParamFiles.Items.Cast(Of String)().ToArray()))
             Assert.Equal(name, p.Ui(Function() p.Form.txtSelectedFile.Text))
         End Using

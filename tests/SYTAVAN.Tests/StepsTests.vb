@@ -89,9 +89,10 @@ Public Class StepsTests
             Dim f As frm_LCIC_WIM_CALIB = w.Form
             NewZeroAndSpan(w)
             Assert.Equal("Step 4 of 5", f.GrSteps.Text)
-            f.txtSpecifyWeight.Text = "60000"
-            Assert.False(f.btnReady.Enabled)
             f.txtSpecifyWeight.Text = "0"
+            Assert.False(f.btnReady.Enabled)
+            Assert.False(f.btnNext.Enabled)
+            f.txtSpecifyWeight.Text = "60000"
             Assert.False(f.btnReady.Enabled)
         End Using
     End Sub

@@ -110,6 +110,10 @@ Public Class NetworkLanguageLibraryTests
         Using p As New TorlatoProgram(SubFormTests.csFillBoard)
             p.Answer = Function(text) If(text.Contains("delete"), DialogResult.Yes, DialogResult.No)
             p.WaitStarted()
+            ' A set-point index outside 1 to 3 goes back to 1, and set-point 1 shows.
+            p.Type(p.Form.cbxSetPointIndex, "5")
+            Assert.Equal("1", p.Ui(Function() p.Form.cbxSetPointIndex.Text))
+            Assert.True(p.Ui(Function() p.Form.txtSetpoint1.Visible))
             ' An empty library: saved to the board and, ticked, to the library as Beans.
             Assert.False(p.Ui(Function() p.Form.btnLibrary.Enabled))
             p.Ui(Sub() p.Form.ChkSave2Library.Checked = True)

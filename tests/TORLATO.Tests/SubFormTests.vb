@@ -45,6 +45,11 @@ Public Class SubFormTests
             p.WaitFor("the value sent", Function() Not FrmA_O.AnalogOutput_Flag)
             Assert.Equal(p.Ui(Function() FrmA_O.SentString).Trim(), CDbl(p.Ask("@").Split(ControlChars.Cr)(0)).ToString())
             p.Type(FrmA_O.txtMaxWgt, "1200")
+            ' A second field edited and put back leaves the first change to save.
+            Dim min As String = p.Ui(Function() FrmA_O.txtMinWgt.Text)
+            p.Type(FrmA_O.txtMinWgt, "1")
+            p.Type(FrmA_O.txtMinWgt, min)
+            Assert.True(p.Ui(Function() FrmA_O.btnSaveToBoard_AO.Enabled))
             p.Click(FrmA_O.btnSaveToBoard_AO)
             p.WaitFor("the save", Function() Not Save_Board_A_O_Flag, 120)
             Assert.Equal(1200.0, p.Register(1055))
@@ -116,7 +121,9 @@ Public Class SubFormTests
 
     <Fact>
     Public Sub SimDotsTable_ReadsEditsUndoesSavesAndShowsTheGraph()
-        Using p As New TorlatoProgram(StartTests.WimBoard(819) & vbLf & "R819=2" & vbLf & "R820=0" & vbLf & "R821=100" & vbLf & "R840=0" & vbLf & "R841=50")
+        ' Rows 4 to 20 (times 300 to 1100) are on the board for the full table.
+        Dim rows As String = String.Join(vbLf, Enumerable.Range(4, 17).Select(Function(k) "R" & (819 + k) & "=" & (50 * k + 100) & vbLf & "R" & (839 + k) & "=" & k))
+        Using p As New TorlatoProgram(StartTests.WimBoard(819) & vbLf & "R819=2" & vbLf & "R820=0" & vbLf & "R821=100" & vbLf & "R840=0" & vbLf & "R841=50" & vbLf & rows)
             p.WaitStarted()
             ' The table keeps its data folder as the current folder, where Windows still finds
             ' COM3 as a device; here the port is a link in the program's folder, so one is put in
@@ -149,6 +156,12 @@ Public Class SubFormTests
             p.Click(t.btnShowGraph)
             p.WaitFor("the graph", Function() File.Exists(Path.Combine(p.Folder, "Hisgraph.log")))
             Assert.Contains("lines", File.ReadAllText(Path.Combine(p.Folder, "Hisgraph.log")))
+            ' The full table's graph: its last sample ends the last row.
+            File.Delete(Path.Combine(p.Folder, "Hisgraph.log"))
+            p.Type(t.txtTableSize, "20")
+            p.WaitFor("row 20", Function() t.Enabled AndAlso t.txt_ArrSD_TimeMS(20).Text = "1100")
+            p.Click(t.btnShowGraph)
+            p.WaitFor("the graph of 20 rows", Function() File.Exists(Path.Combine(p.Folder, "Hisgraph.log")))
         End Using
     End Sub
 
@@ -157,9 +170,8 @@ Public Class SubFormTests
         Using p As New TorlatoProgram(StartTests.WimBoard() & vbLf & "R1127=12" & vbLf & "R1130=100")
             p.WaitStarted()
             p.Click(p.Form.ctmShowSimulatorForm)
-            p.WaitFor("the simulator", Function() p.Form.SimulatorForm IsNot Nothing AndAlso p.Form.SimulatorForm.txtSpeed_Sim_km_h.Text = "12.00")
+            p.WaitFor("the simulator", Function() p.Form.SimulatorForm IsNot Nothing AndAlso p.Form.SimulatorForm.txtSpeed_Sim_km_h.Text = "12.00" AndAlso p.Form.SimulatorForm.txtWeight0.Text = "100.00")
             Dim f As frmWimSimulator = p.Ui(Function() p.Form.SimulatorForm)
-            Assert.Equal("100.00", p.Ui(Function() f.txtWeight0.Text))
             p.Type(f.txtSpeed_Sim_km_h, "15")
             p.Click(f.btnSaveToBord)
             p.WaitFor("the save", Function() Not p.Form.Save_Simulator_Param_Flag AndAlso p.Form.TimerMainLoop.Enabled, 120)
