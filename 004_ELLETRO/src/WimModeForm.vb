@@ -332,12 +332,12 @@ Public Class WimModeForm
     End Sub
 
     Public Sub IsTxBxValid(ByVal sender As TextBox, ByVal fMin As Single, ByVal fMax As Single)
-        Dim iValue As Single
+        Dim fValue As Single
         Try
             If GlobalConsts.IsNumeric2(sender.Text) Then
                 ' The value is range-tested unrounded: "0.03" passes, "180.4" and "-0.4" fail.
-                iValue = CSng(sender.Text)
-                If iValue < fMin Or iValue > fMax Then
+                fValue = CSng(sender.Text)
+                If fValue < fMin Or fValue > fMax Then
                     sender.BackColor = Color.Yellow
                     sender.Focus()
                     LbLErrMessage.Text = "Invalid Data: number out of range [" _
