@@ -247,24 +247,9 @@ Partial Public Class A2d_Weight
                     ' highest samples are written in sample-number order, so the Prev file keeps
                     ' increasing sample numbers. The closing sample then seeds the next window.
                     If (iCounterWgtSampl_in_4_W_Files Mod iCardSamplingRate) = 0 Then
-                        ' When both indexes are equal, the Else branch writes the same sample
-                        ' twice. Each closed window therefore always adds exactly two lines, which
-                        ' the footer count at the end relies on.
-                        If iLast_lowest_Weight_Sample < iLast_Highest_Weight_Sample Then
-                            PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                               CStr(iLast_lowest_Weight_Sample) + " " + _
-                               Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
-                            PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                                CStr(iLast_Highest_Weight_Sample) + "  " + _
-                                Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
-                        Else
-                            PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                                CStr(iLast_Highest_Weight_Sample) + "  " + _
-                                Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
-                            PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                                CStr(iLast_lowest_Weight_Sample) + " " + _
-                                Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
-                        End If
+                        Print_Window_To_Prev_File(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                            iLast_lowest_Weight_Sample, fWeight_of_Last_Lowest_Sample2, _
+                            iLast_Highest_Weight_Sample, fWeight_of_Last_Highest_Sample)
                         iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles = iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles + 1
                         ' below command let us to find the next peak value, and there minimum
                         fWeight_of_Last_Highest_Sample = fWorkHistoryWeightValue_From_Sub_WeightFile
@@ -343,21 +328,9 @@ Partial Public Class A2d_Weight
 
         ' The last window, opened by the last closing sample (or by sample 1), is written here.
         If (Not FlagLess_Then_11_Weight_Samples) AndAlso iCounterWgtSampl_in_4_W_Files > 0 Then
-            If iLast_lowest_Weight_Sample < iLast_Highest_Weight_Sample Then
-                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                   CStr(iLast_lowest_Weight_Sample) + " " + _
-                   Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
-                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                    CStr(iLast_Highest_Weight_Sample) + "  " + _
-                    Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
-            Else
-                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                    CStr(iLast_Highest_Weight_Sample) + "  " + _
-                    Get_WeightInReosolutionFormat(fWeight_of_Last_Highest_Sample, NewResolution_Index))
-                PrintLine(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
-                    CStr(iLast_lowest_Weight_Sample) + " " + _
-                    Get_WeightInReosolutionFormat(fWeight_of_Last_Lowest_Sample2, NewResolution_Index))
-            End If
+            Print_Window_To_Prev_File(iVerticalOrHorizonalDataDL_as_Prev_HisFormatFileNumber, _
+                iLast_lowest_Weight_Sample, fWeight_of_Last_Lowest_Sample2, _
+                iLast_Highest_Weight_Sample, fWeight_of_Last_Highest_Sample)
             iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles = iVerticalOrHorizonalDataOldNumberOfSamplesInLogFiles + 1
         End If
 
@@ -421,6 +394,23 @@ Partial Public Class A2d_Weight
                     GlobalConsts.Flag_Do_GraphTimer_ON = True
                 End If
             End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes a window's lowest and highest samples to the Prev file in sample-number order, so
+    ''' the file keeps increasing sample numbers. When both indexes are equal, the same sample is
+    ''' written twice. Each window therefore always adds exactly two lines, which the footer count
+    ''' relies on.
+    ''' </summary>
+    Private Sub Print_Window_To_Prev_File(ByVal iFileNumber As Integer, ByVal iLowest As Integer, ByVal fLowest As Single, _
+                                          ByVal iHighest As Integer, ByVal fHighest As Single)
+        If iLowest < iHighest Then
+            PrintLine(iFileNumber, CStr(iLowest) + " " + Get_WeightInReosolutionFormat(fLowest, NewResolution_Index))
+            PrintLine(iFileNumber, CStr(iHighest) + "  " + Get_WeightInReosolutionFormat(fHighest, NewResolution_Index))
+        Else
+            PrintLine(iFileNumber, CStr(iHighest) + "  " + Get_WeightInReosolutionFormat(fHighest, NewResolution_Index))
+            PrintLine(iFileNumber, CStr(iLowest) + " " + Get_WeightInReosolutionFormat(fLowest, NewResolution_Index))
         End If
     End Sub
 
