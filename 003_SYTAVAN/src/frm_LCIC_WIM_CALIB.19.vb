@@ -175,11 +175,6 @@ Partial Public Class frm_LCIC_WIM_CALIB
 
             iCntBuf = 20
             i_A2D_current = Read_A2D()
-            ' A reading of 0 is treated as no reading. The filter, the stability update and the
-            ' zero, overflow and sample-weight steps below are all skipped for it.
-            If i_A2D_current = 0 Then
-                GoTo B1
-            End If
         Catch exp2 As Exception
             iCntBuf = 30
 
@@ -199,6 +194,8 @@ Partial Public Class frm_LCIC_WIM_CALIB
             iCntBuf = 20
 
         End Try
+        ' A reading of 0, or a failed read, is treated as no reading. The filter, the stability
+        ' update and the zero, overflow and sample-weight steps below are all skipped for it.
         If i_A2D_current = 0 Then
             GoTo B1
         End If
