@@ -637,7 +637,7 @@ TRY_Again:
                             If iPos >= 0 Then
                                 sCard_version = sCard_version.Substring(iPos)
                             Else
-                                If Debugger.IsAttached Then Debugger.Break()
+                                DoStop()
                             End If
                         End If
                         Add_to_LogFile("Is_LCIC_Port sCard_version " + sCard_version)

@@ -461,7 +461,7 @@ lExit_reading:
                 PortCntrl_B = CStr(i_A2D_current)
                 Do_Sample_Weight(CInt(PortCntrl_B), Zero_A2D_Final)
             Else
-                If Debugger.IsAttached Then Debugger.Break()
+                DoStop()
             End If
             iCntBuf = 1101
             ' The filtered value shown in DLED_A2D, not the current reading, is compared with the

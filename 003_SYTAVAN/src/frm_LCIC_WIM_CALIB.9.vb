@@ -169,7 +169,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
                     End If
                 Else
                     'well that there may be no error like this, but
-                    If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
+                    DoStop()
                 End If
             End If
 

@@ -809,10 +809,10 @@ Partial Public Class A2d_Weight
                     Me.Refresh()
                     Return True
                 End If
-                If Debugger.IsAttached Then Debugger.Break()
+                DoStop()
             End If
         Catch ex As Exception
-            If Debugger.IsAttached Then Debugger.Break()
+            DoStop()
         End Try
         Me.Text = "????"
         Return False

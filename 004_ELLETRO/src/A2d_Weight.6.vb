@@ -476,7 +476,7 @@ Read_Revision:
                                             If iLockedForever >= 0 And OpenCounter < 5 Then
                                                 GoTo Read_Revision
                                             End If
-                                            If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
+                                            DoStop()
                                         End If
                                         Print_Log_A2D_Wgt("Is_LCIC_Port(): If kV >= 0 Then (else)")
                                     End If

@@ -524,7 +524,7 @@ USB_case:
                             If ReturnValue >= 0 Then
                                 sCard_version = sCard_version.Substring(ReturnValue)
                             Else
-                                If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
+                                DoStop()
                             End If
                         End If
                         Add_to_LogFile("Is_LCIC_Port sCard_version " & sCard_version)
