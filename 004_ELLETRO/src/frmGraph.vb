@@ -663,9 +663,6 @@ sort:
         InitXscale()
     End Sub
     Private Sub pctYscale_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pctYscale.Paint
-        Dim formGraphics As Graphics
-        formGraphics = pctGraph.CreateGraphics
-        formGraphics.Dispose()
         Dim g As Graphics = e.Graphics
         Dim yvalueX As String
         Dim MyFont As Font = pctYscale.Font
