@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Dim iBaudRate As Integer = 115200
 
     Public cMaxNumberOfPorts As Integer = 255       ' Maximum number of serial ports to scan 
-    Public RealMaxNumberOfPorts As Integer = 255
+    Public RealMaxNumberOfPorts As Integer = 0
 
     Dim NumDevs As Integer
     ''' <summary>
@@ -120,6 +120,7 @@ Partial Public Class frmMain
         Dim i As Integer
         Dim bResult As Boolean
         btnCheckLCIC.Enabled = False
+        m_IsLCICFound = False
 
         ' Only indexes below RealMaxNumberOfPorts are visited. For example, if ports 3 and 7 were
         ' available, the value is 7 and i runs from 0 to 6.
@@ -471,8 +472,8 @@ Partial Public Class frmMain
         While True
             Thread.Sleep(200) '        Important to give the LCIC board time to send back its response!
             ll = m_CommPort.Read(50)
-            ' A read of 2 bytes or fewer ends the wait, so the loop cannot spin without data.
-            If ll > 2 Then
+            ' A read that finds nothing ends the wait, so the loop cannot spin without data.
+            If ll > 0 Then
                 '
                 ' Reading the response out of serial port
                 ' Board sends back data in a delayed-response manner to reduce crosstalk/noise
