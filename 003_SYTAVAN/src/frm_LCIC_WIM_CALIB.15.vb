@@ -397,8 +397,8 @@ Partial Public Class frm_LCIC_WIM_CALIB
     End Sub
 
     ''' <summary>
-    ''' Reads R31 first. A board default or a value outside 0.5..3 hides the fast digital controls
-    ''' and stops reading.
+    ''' Reads R31 first. A board default, a failed read or a value outside 0.5..3 hides the fast
+    ''' digital controls and stops reading.
     ''' </summary>
     Public Sub Read_SIM_CALIBRATION()
         Dim Resp As String
@@ -406,7 +406,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
         Dim val_sng As Double
 
         Read_LCIC_WIM3("R31" & vbCr, "31", LBLWork, "0.000", Resp)
-        If Resp.IndexOf(csBoardDefaultValue) >= 0 Then
+        If Get_Float_Value_from_board(Resp).IndexOf("--") >= 0 Then
             Do_Interface_ForSIM_CALIBRATION(False)
             Exit Sub
 

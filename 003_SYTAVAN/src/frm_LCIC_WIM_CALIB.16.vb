@@ -169,8 +169,9 @@ Partial Public Class frm_LCIC_WIM_CALIB
             txtZeroBalance_Text = txtZeroBalance_REAL.Text
             txtCL_mV_V_Text = txtLoadCellmV_V_REAL.Text
 
-            ' Any text that CSng cannot parse jumps to the Catch. The error is only logged, the
-            ' function still returns &H7B, and the previous gain and zero texts stay as they were.
+            ' Any text that CSng cannot parse jumps to the Catch. The error is logged, the function
+            ' returns -&H7B as for an out-of-range result, and the gain and zero texts stay as they
+            ' were.
             K_mV_V_SIM_Text = CSng(txtCL_mV_V_SIM_Text)
             txtWeightToVoltage_SIM_Text = CSng(txtMaximumLoad_SIM_Text)
             strtemp = CSng(txtResolution_SIM_Text)
@@ -222,6 +223,7 @@ Partial Public Class frm_LCIC_WIM_CALIB
             Me.Text = "GAIN=" & txtGAIN_Text & "    ZERO = " & txtZERO_A2D_REAL_Text
         Catch ex As Exception
             GlobalConsts.Add_to_LogFile("Do_CALIBEASY_Part1of2() ex=" & ex.Message)
+            Cut_Function = -&H7B
         End Try
 
         Return Cut_Function

@@ -461,7 +461,7 @@ A_400:
             Return True
         End If
 
-        If iCard_version_EX > 4275 And iCard_version_EX < ciReadAfterSave_Max Then Return True
+        If iCard_version_EX > 4275 And iCard_version_EX < 5000 Then Return True
         If iCard_version_EX > 5220 And iCard_version_EX < 6000 Then Return True
 
         Return False

@@ -49,6 +49,26 @@ Public Class StaffTests
     End Sub
 
     <Fact>
+    Public Sub FastDigitalCalibration_IsRefusedWhenTheSimRecordLacksItsMaximumLoad_AndNotOfferedForAnUnreadableMVperV()
+        Using w As New Wizard(WithSim.Where(Function(r) Not r.StartsWith("R34=")).ToArray())
+            Dim f As frm_LCIC_WIM_CALIB = w.Form
+            StepsTests.GoToStep(w, 2)
+            Wizard.Click(f.ChkFast_digital_calibration)
+            f.txtLoadCellmV_V_REAL.Text = "2.5"
+            f.txtZeroBalance_REAL.Text = "1"
+            w.WaitFor(Function() f.btnNext.Enabled)
+            f.btnNext.PerformClick()
+            w.WaitFor(Function() w.Messages.Any(Function(m) m.Contains(Messages.mbxFastDigCalibErr0)))
+            Assert.Equal(2, f.CurStep)
+            Assert.DoesNotContain(w.Messages, Function(m) m.Contains(Messages.sDoYouWantToExit))
+        End Using
+        Using w As New Wizard(StartTests.Calibrated.Concat({"R31=nan"}).ToArray())
+            StepsTests.GoToStep(w, 2)
+            Assert.False(w.Form.ChkFast_digital_calibration.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SerialNumber_IsWrittenWithTheBoardsKey_AndReadAtTheNextStart()
         Using w As Wizard = Staff(StartTests.Calibrated)
             Dim f As frm_LCIC_WIM_CALIB = w.Form
