@@ -128,7 +128,7 @@ Partial Public Class A2d_Weight
                                                     "        Click 'No' to terminate the application.", _
                                                     "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
                         If (resDriver = Windows.Forms.DialogResult.No) Then
-                            m_CommPort.Close()
+                            If Not (m_CommPort Is Nothing) Then m_CommPort.Close()
                             End_Application()
                         Else
                             Driver_TYPE = "COM"

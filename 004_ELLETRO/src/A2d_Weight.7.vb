@@ -621,9 +621,8 @@ Continue1:
             If InFileNum > 0 Then FileClose(InFileNum)
             If ShowFileNum > 0 Then FileClose(ShowFileNum)
             If SendFileNum > 0 Then FileClose(SendFileNum)
+            Return False
         End Try
-        ' Also reached after any exception caught above, so True does not prove both files were
-        ' completed.
         Return True
     End Function
 
