@@ -188,7 +188,8 @@ do_LCIC_Port_USB_case:
 
                                 ' Results 1 and -10 resend the query at the same baud rate until 5
                                 ' queries have been made, then close the port and try the next
-                                ' baud rate.
+                                ' baud rate. With no rate left, the port stays closed and False is
+                                ' returned.
                                 Case -10, 1       '  v2.36 10-08-2014
                                     Add_to_LogFile("Select Case ReturnValue 1, -10")   'v2.43 10-20-2014 
                                     If iCounrer < 5 Then ' Prevent incorrect match the baudrate
@@ -199,6 +200,7 @@ do_LCIC_Port_USB_case:
                                     If Do_New_Baudrate(port) Then
                                         GoTo OpenPort
                                     End If
+                                    Return False
 
                                 ' End terminates the process at once; form closing events do not
                                 ' run.

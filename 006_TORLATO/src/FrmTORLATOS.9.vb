@@ -74,7 +74,6 @@ Partial Public Class FrmTORLATOS
         Else
             Driver_TYPE = "COM"
         End If
-        Driver_TYPE = "llll"
         Select Case Driver_TYPE
             Case "USB"
                 GetUSB_Serial_Numbers()

@@ -30,13 +30,10 @@ Public Class TorlatoProgram
 
     ''' <summary>
     ''' Starts the program; boardData holds data-file lines ("R2006=6382179") that replace or add to
-    ''' those of stubs/board.dat. The marker of the user's earlier choice of the serial port
-    ''' (..\UseSerialPortOnly.txt) is put in place first, and files (name, text) in the program's
-    ''' folder.
+    ''' those of stubs/board.dat. Files (name, text) are put in the program's folder first.
     ''' </summary>
     Public Sub New(Optional ByVal boardData As String = "", Optional ByVal files As String()() = Nothing)
         Directory.CreateDirectory(Folder)
-        File.WriteAllText(Path.Combine(Root, "UseSerialPortOnly.txt"), "UseSerialPortOnly" & vbCrLf)
         For Each f As String() In If(files, New String()() {})
             Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Folder, f(0))))
             File.WriteAllText(Path.Combine(Folder, f(0)), f(1))
