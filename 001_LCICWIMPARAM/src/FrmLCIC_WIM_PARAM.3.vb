@@ -190,6 +190,7 @@ Partial Public Class FrmLCIC_WIM_PARAM
                 End If
 
             Else
+                Do_End_Application() ' no port was chosen, so there is no board to work with
                 Exit Do  ' When F_SEL_PRT.Get_Port_NumberFromFile() fails
             End If  ' (cq >= 1) ..
 
@@ -671,6 +672,7 @@ TRY_Again:
                                     If Do_New_Baudrate(port) Then  ' Try to open with a different  Baudrate
                                         GoTo SKIP_ON_RETUR ' iBaudRateCur has been changed by Do_New_Baudrate(port) 
                                     End If
+                                    Return False
 
                                 Case 0
                                     End ' Forbiden

@@ -94,8 +94,9 @@ ReadVersion:
                     Case Else
                         Select Case Test_1st_Char(s8)
                             ' Results -10 and 1 re-read the version until TimeoutCounter reaches
-                            ' 5, then try the next baud rate from Start. Result 0 terminates the
-                            ' program, and 9 is accepted like "V".
+                            ' 5, then try the next baud rate from Start, and give False when no
+                            ' rate is left. Result 0 terminates the program, and 9 is accepted
+                            ' like "V".
                             Case -10, 1
                                 If TimeoutCounter < 5 Then
                                     GoTo ReadAgain ' try reading version one more time
@@ -104,6 +105,7 @@ ReadVersion:
                                 If Do_New_Baudrate(port) Then
                                     GoTo Start
                                 End If
+                                Return False
                             Case 0
                                 End
 
@@ -428,10 +430,10 @@ Begin:
         Dim index As Integer
         Dim sCurrWidget As String
         sCurrWidget = exp.Message
-        ' Only a message containing the write-error phrase after its first character ends the
-        ' application. Every other error is ignored here.
+        ' Only a message containing the write-error phrase ends the application. Every other error
+        ' is ignored here.
         index = sCurrWidget.IndexOf("Write Error - Bytes Written ")
-        If index > 0 Then
+        If index >= 0 Then
 
             MessageBox.Show("Card not connected", "Attention!!!", _
                               MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -565,6 +567,12 @@ Restart:
 
             If sResponse.Substring(0, slen1) = gsCurSubR_Flag Then
                 iDetectEndOf_MainAddress = sResponse.LastIndexOf(vbCr)
+                ' A reply with no CR after the value (cut short) gives the default, as an
+                ' unparsable value does.
+                If iDetectEndOf_MainAddress <= slen1 Then
+                    Do_defaultValue(txtControl, defaultValue)
+                    Return
+                End If
                 ' The value lies between the echo plus one separator character and the last CR.
                 ' Example: echo "12" and reply "12 3.5" & vbCr give "3.5".
                 sCurWgt = sResponse.Substring(slen1 + 1, iDetectEndOf_MainAddress - 1 - slen1)

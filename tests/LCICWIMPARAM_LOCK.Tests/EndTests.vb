@@ -2,7 +2,8 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' The paths on which LCIC-WIM-PARAM-LOCK tells the user why and ends, run as its own process.
+''' The paths on which LCIC-WIM-PARAM-LOCK tells the user why and ends or refuses the board, run as
+''' its own process.
 ''' </summary>
 Public Class EndTests
 
@@ -29,6 +30,27 @@ Public Class EndTests
             Assert.Contains("sCard_version LCIC-WIM/V3.100", p.Log())
             p.Keys("^Attention!!!$", "Return")
             Assert.True(p.WaitExit())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Start_EndsWhenThePortChooserIsClosed()
+        ' Without the port remembered by an earlier run the chooser waits for the user.
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LastPort.txt"))
+        Using p As New ProgramProcess("LCIC-WIM-PARAM-LOCK.exe")
+            Assert.True(p.WaitWindow("^Port selection$"))
+            p.Keys("^Port selection$", "alt+F4")
+            Assert.True(p.WaitExit())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Start_RefusesAPortWhoseReplyIsNoCardVersionAtAnyBaudRate()
+        Using p As New ProgramProcess("LCIC-WIM-PARAM-LOCK.exe", "V=?LCIC-WIM V3.128")
+            Assert.True(p.WaitWindow("^Communication problem$"))
+            p.Keys("^Communication problem$", "Return")
+            Assert.True(p.WaitWindow("^Error$"))
+            Assert.False(p.WaitWindow("Card-Version", 2))
         End Using
     End Sub
 

@@ -112,7 +112,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
         N = 11
         Do
             N = F_SEL_PRT.Get_Port_NumberFromFile()
-            ' Only port numbers 1..255 are used. Any other value ends the search.
+            ' Only port numbers 1..255 are used. Any other value (no port chosen) ends the program.
             If N >= 1 And N <= 255 Then
                 If iFirstRS485Address = 999 Then
                     Me.m_LCICPort = N
@@ -143,6 +143,7 @@ Partial Public Class FrmLCIC_WIM_PARAM_LOCK
                     End If
                 End If
             Else
+                Do_End_Application()
                 Exit Do
             End If
         Loop
@@ -534,9 +535,9 @@ USB_case:
 
                         Dim sChar As String
                         ' Only a reply starting with "V" skips the check. Codes -10 and 1 resend
-                        ' until 5 sends have been made, then try another baud rate. Code 0 ends
-                        ' the program at once. Code 9 is accepted. Any other code means no board
-                        ' on this port.
+                        ' until 5 sends have been made, then try another baud rate, and mean no
+                        ' board on this port when no rate is left. Code 0 ends the program at
+                        ' once. Code 9 is accepted. Any other code means no board on this port.
                         sChar = sCard_version.Substring(0, 1)
                         If sChar <> "V" Then
                             Select Case Test_1st_Char(CStr(sChar))
@@ -548,6 +549,8 @@ USB_case:
                                         If Do_New_Baudrate(port) = True Then
                                             GoTo Step1
                                         End If
+                                        Is_LCIC_Port = False
+                                        Exit Function
                                     Else
                                         GoTo Step3
                                     End If

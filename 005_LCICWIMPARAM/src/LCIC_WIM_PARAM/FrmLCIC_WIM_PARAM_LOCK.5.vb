@@ -125,8 +125,8 @@ Next1:
                                         End
                                     Case -10, 1
                                         ' Under five attempts, "V" is resent. After that a new
-                                        ' baud rate is tried, and if none is found the loop exits
-                                        ' and parsing goes on with the reply already read.
+                                        ' baud rate is tried, and if none is found the port stays
+                                        ' closed and False is returned.
                                         If TimeoutCounter < 5 Then
                                             Continue Do
                                         End If
@@ -136,7 +136,8 @@ Next1:
                                         End If
                                         'Check for right baud rate before simply closing port
                                         'and ending attempt to connect 
-                                        Exit Do
+                                        Is_LCIC_Port_OLD = False
+                                        Exit Function
                                     Case 9  ' the actual PIB version is less than the standar PIB V1.##-##.###
                                         iCharLoc = 9 'this character location is for all new generation PIB 
                                     Case Else   'in this case the function Test_1st_Char gave negative answers except 0 and 1
@@ -463,7 +464,7 @@ Do_Application_Doevents:
         Dim sExp As String = exp.Message
         Dim iPosError As Integer = sExp.IndexOf("Write Error - Bytes Written ")
         ' Only a write error ends the program. Other errors try to re-activate the RS-485 address.
-        If iPosError > 0 Then
+        If iPosError >= 0 Then
             MessageBox.Show("Card not connected", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End
         End If
@@ -612,6 +613,12 @@ Do_Application_Doevents:
                 ' adding the following code in order to accomedate from 1 to 9999 line length 
                 Dim sEnd As Integer
                 sEnd = sResponse.LastIndexOf(vbCr)
+                ' A reply with no CR after the value (cut short) gives the default, as an
+                ' unparsable value does.
+                If sEnd <= i Then
+                    Do_defaultValue(txtControl, defaultValue)
+                    Exit Do
+                End If
                 ' The character at index i, just after the record number, is skipped, and the
                 ' value runs to the last CR. Example: with i = 2, "12=3.500" & CR gives "3.500".
                 Dim sFormatResponse As String = sResponse.Substring(i + 1, sEnd - 1 - i)
