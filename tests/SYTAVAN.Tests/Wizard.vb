@@ -63,6 +63,7 @@ Public Class Wizard
         GlobalConsts.iErrLogFileCounter = 0
         ParamLockPW.iStartTimeCurrentPassword = 0
         ParamLockPW.Flag_PARAM_LOCK_CORRECT_PW = True
+        ParamLockPW.FLag_TMP_Save_Board2 = False
         Global.SYTAVAN.My.MyApplication.Create_Forms()
         Form.Show()
         WaitFor(Function() Form.Visible AndAlso Form.TimerMainLoop.Enabled, 120)
